@@ -63,7 +63,7 @@ Public Class AppStartup
             ' The handler is attached before CheckUpdate so that every drawing opened later is
             ' checked too. It is only attached when UpdOpn is set at startup.
             AddHandler Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.DocumentCreated, AddressOf DocCreated
-            AppSupport.AppUseBlu = VersionNum(ActEdt()) >= 23.1
+            AppSupport.AppUseBlu = VersionNum() >= 23.1
             CheckUpdate()
         End If
         ' ===================================================

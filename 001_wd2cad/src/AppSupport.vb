@@ -93,6 +93,7 @@ Public Module AppSupport
 
 #End Region
 
+    <System.Runtime.CompilerServices.Extension>
     Public Function HasValidKey(PrcDic As Dictionary(Of String, String), KeyNam As String) As Boolean
         Dim cRes As Boolean = False
         If PrcDic.ContainsKey(KeyNam) Then
@@ -181,9 +182,8 @@ Public Module AppSupport
     Public Function VersionNum() As Single
         Dim cVerNum As Single = 0.0
         Dim cVerMaj As Single = CDbl(Acad.Version.Major)
-        Dim cVerMin As Single = CDbl(Acad.Version.Minor) * 0.01
-        ' For example, major 25 and minor 1 give 25 + 0.01 = 25.01, and formatting with "0.0"
-        ' turns that into 25.0.
+        Dim cVerMin As Single = CDbl(Acad.Version.Minor) * 0.1
+        ' For example, major 25 and minor 1 give 25 + 0.1 = 25.1.
         cVerNum = cVerMaj + cVerMin
         Return CSng(cVerNum.ToString("0.0"))
     End Function

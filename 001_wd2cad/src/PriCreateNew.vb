@@ -123,7 +123,7 @@ Public Class PriCreateNew
                 Dim LnkDat() As String = New String(6) {}
 
                 LnkCod(0) = GroupCode.ApplicationName
-                LnkDat(0) = "ALVOVEX_WD2CAD"
+                LnkDat(0) = "DSTP_WD2CAD"
                 LnkCod(1) = GroupCode.ExtendedDataAsciiString
                 LnkDat(1) = "2.0"
                 LnkCod(2) = GroupCode.ExtendedDataAsciiString

@@ -188,7 +188,7 @@ Public Module PriSupport
                             ' The XDATA is rewritten whether or not the rebuild succeeded. Index 4
                             ' gets the source date under code 1000, the XDATA string code, and the
                             ' next change check compares against it.
-                            RbfDat(4) = WdsObments.GetDateTime(UseDat.FilAct)
+                            UseDat.OrgDat = WdsObments.GetDateTime(UseDat.FilAct)
                             LinkDataSet(RbfDat, UseDat)
                             XdataSet(obj, ResDat, RbfDat)
 
@@ -281,7 +281,7 @@ Public Module PriSupport
                                 Else
                                     EchoString(ActEdt, "DS> Link [" & UseDat.LnkNam & "] Appears Unchanged, Skipped.", True)
                                 End If
-                            Catch ex As Exception
+                            Catch ex As System.Exception
                                 ' When the dates cannot be compared, the block is not queued.
                                 EchoString(ActEdt, "DS> *** System Settings Date Format (MM/DD -vs- DD/MM) Error ***", True)
                             End Try

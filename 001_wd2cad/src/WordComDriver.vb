@@ -41,7 +41,7 @@ Public Class WordComDriver : Implements IDisposable
         Dim SelRng As Object = _WrdApp.Selection.Range
         _WrdApp.ScreenUpdating = False
         If RotAng = 0 Then
-            Dim NewMet As Object = _WrdApp.ActiveDocument.InlineShapes.AddPicture(FilNam, FilNam, Not CLng(FilNam), SelRng)
+            Dim NewMet As Object = _WrdApp.ActiveDocument.InlineShapes.AddPicture(FilNam, False, True, SelRng)
             NewMet.AlternativeText = Prefix(ActEdt) + "\" + FullName(ActEdt)
             ' The scales multiply the inserted size, so 1 keeps it.
             NewMet.Width *= HorScl
@@ -49,7 +49,7 @@ Public Class WordComDriver : Implements IDisposable
         Else
             ' Rotated pictures are inserted as a floating shape so Rotation can be set, then
             ' converted inline. Scaling is applied after the conversion.
-            Dim NewShp As Object = _WrdApp.ActiveDocument.Shapes.AddPicture(FilNam, FilNam, Not CLng(FilNam), , , , , SelRng)
+            Dim NewShp As Object = _WrdApp.ActiveDocument.Shapes.AddPicture(FilNam, False, True, , , , , SelRng)
             With NewShp
                 .AlternativeText = Prefix(ActEdt) + "\" + FullName(ActEdt)
                 .Rotation = RotAng

@@ -33,7 +33,7 @@ Public Class PriManager
                 Dim DatBlk As BlockReference = CType(ObjId.GetObject(OpenMode.ForRead), BlockReference)
                 ' Without xdata under this application name the details grid stays empty and all
                 ' four action buttons stay disabled.
-                If SupExtEntity.XdataGet(DatBlk, "ALVOVEX_WD2CAD", dSize, dData) Then
+                If SupExtEntity.XdataGet(DatBlk, "DSTP_WD2CAD", dSize, dData) Then
                     Dim dLynk As AppSupport.LinkDataType = PriSupport.LinkDataEval(dData)
 
                     DatGrd.Rows.Add("Link Name:", dLynk.LnkNam)
@@ -161,7 +161,7 @@ Public Class PriManager
                 Dim Xtype As Object() = Nothing
                 Dim Xdata As New Dictionary(Of String, String)
 
-                If SupExtEntity.XdataGet(DatBlk, "ALVOVEX_WD2CAD", Xpack, Xtype) Then
+                If SupExtEntity.XdataGet(DatBlk, "DSTP_WD2CAD", Xpack, Xtype) Then
                     Dim dLynk As AppSupport.LinkDataType = PriSupport.LinkDataEval(Xtype)
 
                     Using Manager As New WordComDriver(True)
@@ -203,11 +203,11 @@ Public Class PriManager
     Private Sub LinkGridFill()
         LnkGrd.Rows.Clear()
 
-        ' Selects INSERT entities that carry xdata under ALVOVEX_WD2CAD, across the whole
+        ' Selects INSERT entities that carry xdata under DSTP_WD2CAD, across the whole
         ' drawing.
         Dim HanTypes(1) As TypedValue
         HanTypes.SetValue(New TypedValue(DxfCode.Start, "INSERT"), 0)
-        HanTypes.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, "ALVOVEX_WD2CAD"), 1)
+        HanTypes.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, "DSTP_WD2CAD"), 1)
 
         Dim SelFilter As SelectionFilter = New SelectionFilter(HanTypes)
         Dim SelRslt As PromptSelectionResult = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Editor.SelectAll(SelFilter)

@@ -121,9 +121,7 @@ Public Class PriStyleMan
         Dim strName As String = InputBox("Enter the name to use for the external style file.  Do not include an extension, the application will append its own.", "Save Style", StyLst.Text).Trim
         If strName <> "" Then
             Dim doSav As Boolean = True
-            ' The extension is lowercase here but uppercase elsewhere. This still matches because
-            ' Windows paths ignore case.
-            Dim StyFil As String = My.Application.Info.DirectoryPath & "\Data\" & strName & "." & LCase("WSS")
+            Dim StyFil As String = My.Application.Info.DirectoryPath & "\Data\" & strName & ".WSS"
             If IO.File.Exists(StyFil) Then
                 ' A read-only file is never overwritten; the user is warned instead.
                 If CBool(GetAttr(StyFil) And Microsoft.VisualBasic.FileAttribute.ReadOnly) Then
