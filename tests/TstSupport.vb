@@ -53,7 +53,7 @@ Public Module TstSupport
         For Each Frm As Form In Application.OpenForms.Cast(Of Form).ToList
             If Not Frm.Visible Then Continue For
             If Frm.GetType.Name.Contains("MessageBox") Then
-                MsgLst.Add(String.Join(" ", Frm.Controls.Cast(Of Control).Select(Function(C) C.Text)) & " " & Frm.Text)
+                MsgLst.Add(CStr(Frm.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Frm)))
                 Frm.Close()
             Else
                 Dim Idx As Integer = FrmAct.FindIndex(Function(K) K.Key Is Frm.GetType)
@@ -73,6 +73,29 @@ Public Module TstSupport
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         Loop
+    End Sub
+
+    Public Function Ctl(Frm As Form, CtlNam As String) As Control
+        Return Frm.Controls.Find(CtlNam, True)(0)
+    End Function
+
+    Public Sub Click(Frm As Form, CtlNam As String)
+        DirectCast(Ctl(Frm, CtlNam), Button).PerformClick()
+    End Sub
+
+    Private CmdLod As Boolean = False
+
+    ''' <summary>
+    ''' Runs a command as typed at the Command: prompt, the plug-in loaded once with NETLOAD (its
+    ''' licence refusal answered).
+    ''' </summary>
+    Public Sub Command(CmdNam As String)
+        If Not CmdLod Then
+            OnDialog(Of AppAbout)(Sub(F) F.Close())
+            Autodesk.AutoCAD.AcadConsole.NetLoad(GetType(AppCommands).Assembly.Location)
+            CmdLod = True
+        End If
+        Autodesk.AutoCAD.AcadConsole.RunCommand(CmdNam)
     End Sub
 
 #Region " Word documents "

@@ -1,0 +1,42 @@
+Imports System.IO
+Imports Xunit
+Imports Autodesk.AutoCAD.DatabaseServices
+
+''' <summary>
+''' One test a job, each run as the user runs it: the command, its dialog answered, the drawing
+''' and the Word document it works on.
+''' </summary>
+Public Class JobTests
+
+    <Fact>
+    Public Sub J04_NewBlockFromWordSelection()
+        Dim DocFil As String = MakeDocx(Path.Combine(TstDir("j04"), "spec.docx"), "*Title", "First line", "Second line")
+        OpenInWord(DocFil & ":1-2")
+        NewDrawing("5,7")
+        OnDialog(Of PriCreateNew)(Sub(F)
+                                      Ctl(F, "StyLst").Text = "!defaults"
+                                      Ctl(F, "SclFac").Text = "2"
+                                      Click(F, "InsPik")
+                                      CType(Ctl(F, "SavFil"), CheckBox).Checked = True
+                                      CType(Ctl(F, "ClsDia"), CheckBox).Checked = True
+                                      Click(F, "Accept")
+                                  End Sub)
+        Command("WDNEW")
+
+        Dim Bkr As BlockReference = Assert.Single(LinkRefs())
+        Assert.StartsWith("WD2CAD_", Bkr.Name)
+        Assert.Equal(5.0, Bkr.Position.X)
+        Assert.Equal(7.0, Bkr.Position.Y)
+        Assert.Equal(2.0, Bkr.ScaleFactors.X)
+        Assert.Equal({"Title", "First line"}, BlockText(Bkr))
+        Dim LnkRec() As String = LinkRecord(Bkr)
+        Assert.Equal({"DSTP_WD2CAD", "2.0", DocFil, Bkr.Name}, LnkRec.Take(4))
+        Assert.Equal({"!defaults", "2.000000"}, LnkRec.Skip(5))
+        Assert.Contains("A new link named " & Bkr.Name & " was created.", Printed())
+
+        Dim WrdApp As Object = OpenInWord(DocFil)
+        WrdApp.ActiveDocument.Bookmarks(Bkr.Name).Select()
+        Assert.Equal(2, WrdApp.Selection.Paragraphs.Count)
+    End Sub
+
+End Class
