@@ -146,19 +146,20 @@ Public Module SupExtDatabase
 #Region " Drawing Versions "
 
     ''' <summary>
-    ''' The version of a drawing file from its first six characters ("AC1032" gives 1032), 0 when
-    ''' the file is not a drawing.
+    ''' The version of a drawing file from its first six characters ("AC1032" gives 1032);
+    ''' Integer.MaxValue when the file is missing or not a drawing, so that PriDwgUpdate's
+    ''' "<= DwgVersMax" check reports it as incompatible instead of reading it.
     ''' </summary>
     Public Function DwgVersInt(FilNam As String) As Integer
-        If Not IO.File.Exists(FilNam) Then Return 0
+        If Not IO.File.Exists(FilNam) Then Return Integer.MaxValue
         Dim VerBuf(5) As Byte
         Using FilStr As New IO.FileStream(FilNam, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite)
-            If FilStr.Read(VerBuf, 0, 6) < 6 Then Return 0
+            If FilStr.Read(VerBuf, 0, 6) < 6 Then Return Integer.MaxValue
         End Using
         Dim VerStr As String = System.Text.Encoding.ASCII.GetString(VerBuf)
         Dim VerNum As Integer = 0
         If VerStr.StartsWith("AC") AndAlso Integer.TryParse(VerStr.Substring(2), VerNum) Then Return VerNum
-        Return 0
+        Return Integer.MaxValue
     End Function
 
     ''' <summary>
