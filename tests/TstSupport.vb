@@ -60,7 +60,13 @@ Public Module TstSupport
                 If Idx >= 0 Then
                     Dim Act As Action(Of Form) = FrmAct(Idx).Value
                     FrmAct.RemoveAt(Idx)
-                    Act(Frm)
+                    Try
+                        Act(Frm)
+                    Catch ex As Exception
+                        ' A failed answer closes its dialog, so the timer and the test go on.
+                        MsgLst.Add(ex.Message)
+                        Frm.Close()
+                    End Try
                 End If
             End If
         Next
@@ -91,8 +97,9 @@ Public Module TstSupport
     ''' </summary>
     Public Sub Command(CmdNam As String)
         If Not CmdLod Then
-            OnDialog(Of AppAbout)(Sub(F) F.Close())
+            FrmAct.Insert(0, New KeyValuePair(Of Type, Action(Of Form))(GetType(AppAbout), Sub(F) F.Close()))
             Autodesk.AutoCAD.AcadConsole.NetLoad(GetType(AppCommands).Assembly.Location)
+            MsgLst.Clear()
             CmdLod = True
         End If
         Autodesk.AutoCAD.AcadConsole.RunCommand(CmdNam)

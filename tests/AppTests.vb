@@ -1,0 +1,160 @@
+Imports System.IO
+Imports Microsoft.Win32
+Imports Xunit
+
+''' <summary>
+''' The application's own jobs: loading (the licence check and what lies behind it), the About
+''' and Defaults dialogs, and the Help button of each dialog.
+''' </summary>
+Public Class AppTests
+
+    <Fact>
+    Public Sub J01_LoadRefusedThenDrawingOpenUpdatesLinks()
+        Dim DocFil As String = NewLink("j01")
+        Dim AbtSho As Boolean = False
+        OnDialog(Of AppAbout)(Sub(F)
+                                  AbtSho = True
+                                  F.Close()
+                              End Sub)
+        Autodesk.AutoCAD.AcadConsole.NetLoad(GetType(AppCommands).Assembly.Location)
+        Assert.True(AbtSho)
+        Assert.Contains("WD2CAD application is disabled.", MsgLst)
+        Assert.Contains("Cannot load assembly", Printed())
+        Answer("")
+        Assert.True(Autodesk.AutoCAD.AcadConsole.RunCommand("WDUPDATE"))
+
+        ' Behind the check: a drawing opens while UpdOpn is on and its document has changed.
+        Dim AppKey As String = ProductKeyFull(ActEdt()) & "\Applications\WD2CAD"
+        Registry.CurrentUser.DeleteSubKeyTree(AppKey, False)
+        RegPutValue("WD2CAD", "Defaults", "UpdOpn", True)
+        RegPutValue("WD2CAD", "Defaults", "DelTim", "0")
+        Dim OldRec() As String = LinkRecord(LinkRefs()(0))
+        File.SetLastWriteTime(DocFil, Now.AddMinutes(5))
+        Dim App As New AppStartup
+        OnDialog(Of AppAbout)(Sub(F) F.Close())
+        Assert.Throws(Of Autodesk.AutoCAD.Runtime.Exception)(Sub() App.Initialize())
+        App.DocCreated(Nothing, Nothing)
+
+        Dim DllDir As String = Path.GetDirectoryName(GetType(AppCommands).Assembly.Location) & "\"
+        Using Key As RegistryKey = Registry.CurrentUser.OpenSubKey(AppKey)
+            Assert.StartsWith("Word2CAD: links ranges of Word documents", CStr(Key.GetValue("DESCRIPTION")))
+            Assert.Equal({DllDir & "wd2cad.dll", "2", "1"}, {"LOADER", "LOADCTRLS", "MANAGED"}.Select(Function(N) CStr(Key.GetValue(N))))
+        End Using
+        Assert.Contains("Unable to load customization file """ & DllDir & "WD2CAD.cuix""", Printed())
+        Assert.Contains("DS> AlreMex WD2CAD 2.1 (" & IntPtr.Size * 8 & "bit) Loaded", Printed())
+        Dim NewRec() As String = LinkRecord(LinkRefs()(0))
+        Assert.Contains("DS> Processing (" & NewRec(3) & ") of (" & DocFil & ")", Printed())
+        Assert.NotEqual(OldRec(4), NewRec(4))
+    End Sub
+
+    <Fact>
+    Public Sub J02_AboutShowsProductAndActivationIsRefused()
+        NewDrawing()
+        Dim PrdTxt() As String = Nothing
+        Dim StaTxt As String = ""
+        OnDialog(Of AppAbout)(Sub(F) F.BeginInvoke(Sub()
+                                  PrdTxt = {Ctl(F, "PrdNam").Text, Ctl(F, "PrdVer").Text, Ctl(F, "AsmNam").Text, Ctl(F, "AppSta").Text}
+                                  Ctl(F, "UserName").Text = "Ann Smith"
+                                  Ctl(F, "Email").Text = "ann@example.com"
+                                  Ctl(F, "AppSerial").Text = (214 * 65536 + 4) & "-0001"
+                                  Click(F, "ActivateButton")
+                                  StaTxt = Ctl(F, "AppSta").Text
+                                  F.Close()
+                              End Sub))
+        Command("WDABOUT")
+
+        Assert.Equal({"WD2CAD", "Version 2.1.0.0", "WD2CAD.dll", "Trial has not started or has been tampered: 100"}, PrdTxt)
+        Assert.Equal({"Activation failed!"}, MsgLst)
+        Assert.Equal("Error activating the license: 100", StaTxt)
+    End Sub
+
+    <Fact>
+    Public Sub AboutActivateChecksNameEmailAndSerial()
+        NewDrawing()
+        OnDialog(Of AppAbout)(Sub(F) F.BeginInvoke(Sub()
+                                  Ctl(F, "UserName").Text = ""
+                                  Ctl(F, "Email").Text = "ann@example.com"
+                                  Ctl(F, "AppSerial").Text = (214 * 65536 + 4) & "-0001"
+                                  Click(F, "ActivateButton")
+                                  Ctl(F, "UserName").Text = "Ann Smith"
+                                  Ctl(F, "Email").Text = "ann.example.com"
+                                  Click(F, "ActivateButton")
+                                  Ctl(F, "Email").Text = "ann@example.com"
+                                  Ctl(F, "AppSerial").Text = (214 * 65536 + 33) & "-0001"
+                                  Click(F, "ActivateButton")
+                                  F.Close()
+                              End Sub))
+        Command("WDABOUT")
+
+        Assert.Equal({"Empty User Name", "Incorrect Email Address", "Invalid Serial Number"}, MsgLst)
+    End Sub
+
+    <Fact>
+    Public Sub J03_DefaultsKeptInRegistry()
+        NewDrawing()
+        OnDialog(Of AppDefaults)(Sub(F)
+                                     CType(Ctl(F, "UpdOpn"), CheckBox).Checked = False
+                                     Ctl(F, "DelTim").Text = "30"
+                                     Ctl(F, "RtfCls").Text = "RichTextExt"
+                                     Click(F, "Accept")
+                                 End Sub)
+        Dim ShoTxt() As String = Nothing
+        OnDialog(Of AppDefaults)(Sub(F)
+                                     ShoTxt = {CType(Ctl(F, "UpdOpn"), CheckBox).Checked.ToString, Ctl(F, "DelTim").Text, Ctl(F, "RtfCls").Text}
+                                     F.Close()
+                                 End Sub)
+        Try
+            Command("WDDEFAULTS")
+            Assert.Equal({"False", "30", "RichTextExt"}, {"UpdOpn", "DelTim", "RtfDrv"}.Select(Function(N) CStr(RegGetValue("WD2CAD", "Defaults", N, ""))))
+            Command("WDDEFAULTS")
+            Assert.Equal({"False", "30", "RichTextExt"}, ShoTxt)
+        Finally
+            ' Back to the defaults the other jobs start from (RichTextExt is Windows-only)
+            RegPutValue("WD2CAD", "Defaults", "UpdOpn", True)
+            RegPutValue("WD2CAD", "Defaults", "DelTim", "0")
+            RegPutValue("WD2CAD", "Defaults", "RtfDrv", "RichTextBox")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J12_HelpButtonOfEachDialog()
+        NewLink("j12")
+        Dim ClkHlp = Sub(F As Form, BtnNam As String) F.BeginInvoke(Sub()
+                                                                        Click(F, BtnNam)
+                                                                        AppPrcLst.Clear() ' WDPROPS then rebuilds nothing
+                                                                        F.Close()
+                                                                    End Sub)
+        OnDialog(Of AppDefaults)(Sub(F) ClkHlp(F, "ShoHlp")) : Command("WDDEFAULTS")
+        OnDialog(Of PriCreateNew)(Sub(F) ClkHlp(F, "ShoHlp")) : Command("WDNEW")
+        OnDialog(Of SecWmfExport)(Sub(F) ClkHlp(F, "HelpShow")) : Command("WDEXPORT")
+        OnDialog(Of PriDwgUpdate)(Sub(F) ClkHlp(F, "ShoHlp")) : Command("WDDWGUPDATE")
+        OnDialog(Of PriManager)(Sub(F) ClkHlp(F, "ShoHlp")) : Command("WDMANAGER")
+        OnDialog(Of PriStyleMan)(Sub(F) ClkHlp(F, "ShoHlp")) : Command("WDSTYLES")
+        Answer(LinkRefs()(0).Handle.ToString)
+        OnDialog(Of PriProperties)(Sub(F) ClkHlp(F, "ShoHlp")) : Command("WDPROPS")
+
+        ' Mono has no help viewer: its message names the file Help.ShowHelp was given.
+        Dim DllDir As String = Path.GetDirectoryName(GetType(AppCommands).Assembly.Location)
+        Dim HlpFil = {"Defaults", "PlaceNew", "DwgExport", "DwgUpdate", "Manager", "StyleMan", "ExistProp"}.Select(Function(T) Path.Combine(DllDir, "Help", T & ".htm"))
+        Assert.Equal(HlpFil, MsgLst.Where(Function(M) M.Contains("help viewer")).Select(Function(M) M.Split(""""c)(1)))
+        Assert.All(HlpFil, Sub(F) Assert.True(File.Exists(F), F))
+    End Sub
+
+    ''' <summary>A new drawing with one linked block made by WDNEW (as in J04); its document.</summary>
+    Private Function NewLink(DirNam As String) As String
+        Dim DocFil As String = MakeDocx(Path.Combine(TstDir(DirNam), "spec.docx"), "Title", "First line")
+        OpenInWord(DocFil & ":1-2")
+        RegPutValue("WD2CAD", "Defaults", "RtfDrv", "RichTextBox")
+        NewDrawing("5,7")
+        OnDialog(Of PriCreateNew)(Sub(F)
+                                      Ctl(F, "StyLst").Text = "!defaults"
+                                      Click(F, "InsPik")
+                                      CType(Ctl(F, "SavFil"), CheckBox).Checked = True
+                                      CType(Ctl(F, "ClsDia"), CheckBox).Checked = True
+                                      Click(F, "Accept")
+                                  End Sub)
+        Command("WDNEW")
+        Return DocFil
+    End Function
+
+End Class
