@@ -10,7 +10,7 @@ Public Class AppTests
 
     <Fact>
     Public Sub J01_LoadRefusedThenDrawingOpenUpdatesLinks()
-        Dim DocFil As String = NewLink("j01")
+        Dim DocFil As String = DrawingWithLink("j01")
         Dim AbtSho As Boolean = False
         OnDialog(Of AppAbout)(Sub(F)
                                   AbtSho = True
@@ -118,7 +118,7 @@ Public Class AppTests
 
     <Fact>
     Public Sub J12_HelpButtonOfEachDialog()
-        NewLink("j12")
+        DrawingWithLink("j12")
         Dim ClkHlp = Sub(F As Form, BtnNam As String) F.BeginInvoke(Sub()
                                                                         Click(F, BtnNam)
                                                                         AppPrcLst.Clear() ' WDPROPS then rebuilds nothing
@@ -141,19 +141,10 @@ Public Class AppTests
     End Sub
 
     ''' <summary>A new drawing with one linked block made by WDNEW (as in J04); its document.</summary>
-    Private Function NewLink(DirNam As String) As String
+    Private Function DrawingWithLink(DirNam As String) As String
         Dim DocFil As String = MakeDocx(Path.Combine(TstDir(DirNam), "spec.docx"), "Title", "First line")
-        OpenInWord(DocFil & ":1-2")
-        RegPutValue("WD2CAD", "Defaults", "RtfDrv", "RichTextBox")
-        NewDrawing("5,7")
-        OnDialog(Of PriCreateNew)(Sub(F)
-                                      Ctl(F, "StyLst").Text = "!defaults"
-                                      Click(F, "InsPik")
-                                      CType(Ctl(F, "SavFil"), CheckBox).Checked = True
-                                      CType(Ctl(F, "ClsDia"), CheckBox).Checked = True
-                                      Click(F, "Accept")
-                                  End Sub)
-        Command("WDNEW")
+        NewDrawing()
+        NewLink(DocFil, "5,7")
         Return DocFil
     End Function
 

@@ -11,17 +11,8 @@ Public Class JobTests
     <Fact>
     Public Sub J04_NewBlockFromWordSelection()
         Dim DocFil As String = MakeDocx(Path.Combine(TstDir("j04"), "spec.docx"), "*Title", "First line", "Second line")
-        OpenInWord(DocFil & ":1-2")
-        NewDrawing("5,7")
-        OnDialog(Of PriCreateNew)(Sub(F)
-                                      Ctl(F, "StyLst").Text = "!defaults"
-                                      Ctl(F, "SclFac").Text = "2"
-                                      Click(F, "InsPik")
-                                      CType(Ctl(F, "SavFil"), CheckBox).Checked = True
-                                      CType(Ctl(F, "ClsDia"), CheckBox).Checked = True
-                                      Click(F, "Accept")
-                                  End Sub)
-        Command("WDNEW")
+        NewDrawing()
+        NewLink(DocFil, "5,7")
 
         Dim Bkr As BlockReference = Assert.Single(LinkRefs())
         Assert.StartsWith("WD2CAD_", Bkr.Name)

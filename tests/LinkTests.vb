@@ -250,27 +250,6 @@ Public Class LinkTests
         RegPutValue("WD2CAD", "Defaults", "RtfDrv", "RichTextBox")
     End Sub
 
-    ''' <summary>
-    ''' A link made with WDNEW from the document's first two paragraphs, inserted at InsPnt
-    ''' ("x,y") at scale 2 with the document saved; its handle.
-    ''' </summary>
-    Private Function NewLink(DocFil As String, InsPnt As String) As String
-        ' Block names are keyed by the second.
-        Threading.Thread.Sleep(1000)
-        OpenInWord(DocFil & ":1-2")
-        Answer(InsPnt)
-        OnDialog(Of PriCreateNew)(Sub(F)
-                                      Ctl(F, "StyLst").Text = "!defaults"
-                                      Ctl(F, "SclFac").Text = "2"
-                                      Click(F, "InsPik")
-                                      CType(Ctl(F, "SavFil"), CheckBox).Checked = True
-                                      CType(Ctl(F, "ClsDia"), CheckBox).Checked = True
-                                      Click(F, "Accept")
-                                  End Sub)
-        Command("WDNEW")
-        Return LinkRefs().Last.Handle.ToString
-    End Function
-
     ''' <summary>An empty block BlkNam at the origin carrying the link record RecVal; its handle.</summary>
     Private Function AddLink(BlkNam As String, ParamArray RecVal() As String) As String
         Dim Dbs As Database = Acad.DocumentManager.MdiActiveDocument.Database

@@ -156,6 +156,28 @@ Public Module TstSupport
 
 #Region " Drawing "
 
+    ''' <summary>
+    ''' A link made with WDNEW from the document's first two paragraphs, inserted at InsPnt
+    ''' ("x,y") at scale 2 with the document saved; its handle.
+    ''' </summary>
+    Public Function NewLink(DocFil As String, InsPnt As String) As String
+        ' Block names are keyed by the second.
+        Threading.Thread.Sleep(1000)
+        OpenInWord(DocFil & ":1-2")
+        RegPutValue("WD2CAD", "Defaults", "RtfDrv", "RichTextBox")
+        Answer(InsPnt)
+        OnDialog(Of PriCreateNew)(Sub(F)
+                                      Ctl(F, "StyLst").Text = "!defaults"
+                                      Ctl(F, "SclFac").Text = "2"
+                                      Click(F, "InsPik")
+                                      CType(Ctl(F, "SavFil"), CheckBox).Checked = True
+                                      CType(Ctl(F, "ClsDia"), CheckBox).Checked = True
+                                      Click(F, "Accept")
+                                  End Sub)
+        Command("WDNEW")
+        Return LinkRefs().Last.Handle.ToString
+    End Function
+
     ''' <summary>The linked blocks (references with WD2CAD xdata) of model space.</summary>
     Public Function LinkRefs() As List(Of BlockReference)
         Dim RefLst As New List(Of BlockReference)
