@@ -63,9 +63,9 @@ Public Class AppTests
                               End Sub))
         Command("WDABOUT")
 
-        Assert.Equal({"WD2CAD", "Version 2.1.0.0", "WD2CAD.dll", "Trial has not started or has been tampered: 100"}, PrdTxt)
+        Assert.Equal({"WD2CAD", "Version 2.1.0.0", "WD2CAD.dll", "Trial has not started or has been tampered: 6"}, PrdTxt)
         Assert.Equal({"Activation failed!"}, MsgLst)
-        Assert.Equal("Error activating the license: 100", StaTxt)
+        Assert.Equal("Error activating the license: 6", StaTxt)
     End Sub
 
     <Fact>

@@ -6,17 +6,17 @@
 Namespace Cryptlex
 
     ' ====================================================================
-    ' Status codes
+    ' Status codes (the stand-in's own numbers; 0 is OK, as the caller tests)
     ' ====================================================================
     Public Class LexStatusCodes
         Public Const LA_OK As Integer = 0
         Public Const LA_FAIL As Integer = 1
-        Public Const LA_EXPIRED As Integer = 20
-        Public Const LA_SUSPENDED As Integer = 21
-        Public Const LA_GRACE_PERIOD_OVER As Integer = 22
-        Public Const LA_TRIAL_EXPIRED As Integer = 25
+        Public Const LA_EXPIRED As Integer = 2
+        Public Const LA_SUSPENDED As Integer = 3
+        Public Const LA_GRACE_PERIOD_OVER As Integer = 4
+        Public Const LA_TRIAL_EXPIRED As Integer = 5
         ' The stand-in's answer to every request: the licence (or trial) is not activated.
-        Public Const LA_E_NOT_ACTIVATED As Integer = 100
+        Public Const LA_E_NOT_ACTIVATED As Integer = 6
     End Class
 
     Public Class LexActivatorException
