@@ -200,18 +200,6 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         End Function
     End Class
 
-    Public Class AcadSelectionSet
-        Friend Ids As ObjectId()
-        Friend Sub New(ids As ObjectId())
-            Me.Ids = ids
-        End Sub
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Ids.Length
-            End Get
-        End Property
-    End Class
-
     Public Class AcadDocument
         Private Doc As Document
         Friend Sub New(doc As Document)
@@ -221,7 +209,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         ' The editor's implied selection.
         Public ReadOnly Property ActiveSelectionSet As Object
             Get
-                Return New AcadSelectionSet(Doc.Editor.ImpliedIds)
+                Return New SelectionSet(Doc.Editor.ImpliedIds)
             End Get
         End Property
 
@@ -237,7 +225,7 @@ Namespace Autodesk.AutoCAD.ApplicationServices
         Public Sub Export(FileName As String, Extension As String, SelectionSet As Object)
             If Not String.Equals(Extension, "WMF", StringComparison.OrdinalIgnoreCase) Then Throw New COMException("Invalid argument Extension in Export")
             Dim Txts As New List(Of MText)
-            For Each Id In CType(SelectionSet, AcadSelectionSet).Ids
+            For Each Id In CType(SelectionSet, SelectionSet).GetObjectIds
                 If Id.IsValid AndAlso Not Id.IsErased AndAlso TypeOf Id.GetObject(OpenMode.ForRead) Is MText Then Txts.Add(CType(Id.GetObject(OpenMode.ForRead), MText))
             Next
             WmfWriter.Write(FileName & ".wmf", Txts)
