@@ -30,17 +30,21 @@ Public Class AppTests
         RegPutValue("WD2CAD", "Defaults", "DelTim", "0")
         Dim OldRec() As String = LinkRecord(LinkRefs()(0))
         File.SetLastWriteTime(DocFil, Now.AddMinutes(5))
-        Dim App As New AppStartup
-        OnDialog(Of AppAbout)(Sub(F) F.Close())
-        Assert.Throws(Of Autodesk.AutoCAD.Runtime.Exception)(Sub() App.Initialize())
-        App.DocCreated(Nothing, Nothing)
+        ' A second load hooks up again and finds the partial menu loaded.
+        For Each App As AppStartup In {New AppStartup, New AppStartup}
+            OnDialog(Of AppAbout)(Sub(F) F.Close())
+            Assert.Throws(Of Autodesk.AutoCAD.Runtime.Exception)(Sub() App.Initialize())
+            App.DocCreated(Nothing, Nothing)
+        Next
 
         Dim DllDir As String = Path.GetDirectoryName(GetType(AppCommands).Assembly.Location) & "\"
         Using Key As RegistryKey = Registry.CurrentUser.OpenSubKey(AppKey)
             Assert.StartsWith("Word2CAD: links ranges of Word documents", CStr(Key.GetValue("DESCRIPTION")))
-            Assert.Equal({DllDir & "wd2cad.dll", "2", "1"}, {"LOADER", "LOADCTRLS", "MANAGED"}.Select(Function(N) CStr(Key.GetValue(N))))
+            Assert.Equal({DllDir & "WD2CAD.dll", "2", "1"}, {"LOADER", "LOADCTRLS", "MANAGED"}.Select(Function(N) CStr(Key.GetValue(N))))
         End Using
-        Assert.Contains("Unable to load customization file """ & DllDir & "WD2CAD.cuix""", Printed())
+        Dim MnuGrp As IEnumerable(Of Object) = Autodesk.AutoCAD.ApplicationServices.Application.AcadApplication.MenuGroups
+        Assert.Equal({"WD2CAD"}, MnuGrp.Select(Function(G) CStr(G.Name)))
+        Assert.DoesNotContain("Unable to load customization file", Printed())
         Assert.Contains("DS> AlreMex WD2CAD 2.1 (" & IntPtr.Size * 8 & "bit) Loaded", Printed())
         Dim NewRec() As String = LinkRecord(LinkRefs()(0))
         Assert.Contains("DS> Processing (" & NewRec(3) & ") of (" & DocFil & ")", Printed())
@@ -53,7 +57,7 @@ Public Class AppTests
         Dim PrdTxt() As String = Nothing
         Dim StaTxt As String = ""
         OnDialog(Of AppAbout)(Sub(F) F.BeginInvoke(Sub()
-                                  PrdTxt = {Ctl(F, "PrdNam").Text, Ctl(F, "PrdVer").Text, Ctl(F, "AsmNam").Text, Ctl(F, "AppSta").Text}
+                                  PrdTxt = {Ctl(F, "PrdNam").Text, Ctl(F, "PrdVer").Text, Ctl(F, "AsmNam").Text, Ctl(F, "FilDat").Text, Ctl(F, "AppSta").Text}
                                   Ctl(F, "UserName").Text = "Ann Smith"
                                   Ctl(F, "Email").Text = "ann@example.com"
                                   Ctl(F, "AppSerial").Text = (214 * 65536 + 4) & "-0001"
@@ -63,7 +67,8 @@ Public Class AppTests
                               End Sub))
         Command("WDABOUT")
 
-        Assert.Equal({"WD2CAD", "Version 2.1.0.0", "WD2CAD.dll", "Trial has not started or has been tampered: 6"}, PrdTxt)
+        Dim DllDat As String = CStr(File.GetLastWriteTime(GetType(AppCommands).Assembly.Location))
+        Assert.Equal({"WD2CAD", "Version 2.1.0.0", "WD2CAD.dll", DllDat, "Trial has not started or has been tampered: 6"}, PrdTxt)
         Assert.Equal({"Activation failed!"}, MsgLst)
         Assert.Equal("Error activating the license: 6", StaTxt)
     End Sub

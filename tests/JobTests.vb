@@ -10,16 +10,16 @@ Public Class JobTests
 
     <Fact>
     Public Sub J04_NewBlockFromWordSelection()
-        Dim DocFil As String = MakeDocx(Path.Combine(TstDir("j04"), "spec.docx"), "*Title", "First line", "Second line")
+        Dim DocFil As String = MakeDocx(Path.Combine(TstDir("j04"), "spec.docx"), "*Title", "First line", "Last", "Not selected")
         NewDrawing()
-        NewLink(DocFil, "5,7")
+        NewLink(DocFil, "5,7", "1-3")
 
         Dim Bkr As BlockReference = Assert.Single(LinkRefs())
         Assert.StartsWith("WD2CAD_", Bkr.Name)
         Assert.Equal(5.0, Bkr.Position.X)
         Assert.Equal(7.0, Bkr.Position.Y)
         Assert.Equal(2.0, Bkr.ScaleFactors.X)
-        Assert.Equal({"Title", "First line"}, BlockText(Bkr))
+        Assert.Equal({"Title", "First line", "Last"}, BlockText(Bkr))
         Dim LnkRec() As String = LinkRecord(Bkr)
         Assert.Equal({"DSTP_WD2CAD", "2.0", DocFil, Bkr.Name}, LnkRec.Take(4))
         Assert.Equal({"!defaults", "2.000000"}, LnkRec.Skip(5))
@@ -27,7 +27,7 @@ Public Class JobTests
 
         Dim WrdApp As Object = OpenInWord(DocFil)
         WrdApp.ActiveDocument.Bookmarks(Bkr.Name).Select()
-        Assert.Equal(2, WrdApp.Selection.Paragraphs.Count)
+        Assert.Equal(3, WrdApp.Selection.Paragraphs.Count)
     End Sub
 
 End Class

@@ -27,7 +27,7 @@ Public Class ManageTests
         AddLink("WD2CAD_20230101000000", DocFil & ".gone", Now, Point3d.Origin, 1)
         AddLink("", "", Now, Point3d.Origin, 1)
 
-        Dim LnkLst As New List(Of String)
+        Dim LnkLst As New List(Of String), DelLst As New List(Of String)
         Dim MisDic As Dictionary(Of String, String) = Nothing, DetDic As Dictionary(Of String, String) = Nothing
         OnDialog(Of PriManager)(Sub(F)
                                     Dim LnkGrd As DataGridView = Ctl(F, "LnkGrd")
@@ -40,6 +40,10 @@ Public Class ManageTests
                                     DetDic = Details(F)
                                     Reply(Function(B) B.GetType.Name.Contains("MessageBox"), Sub(B) ClickText(B, "Yes"))
                                     Click(F, "OptDel")
+                                    For R As Integer = 0 To LnkGrd.RowCount - 1
+                                        DelLst.Add(CStr(LnkGrd(0, R).Value))
+                                    Next
+                                    DelLst.Add(Ctl(F, "LnkFrm").Text)
                                     Click(F, "Cancel")
                                 End Sub)
         Command("WDMANAGER")
@@ -55,6 +59,7 @@ Public Class ManageTests
         Assert.Equal({"5.00", "7.00", "2.00"}, {DetDic("InsPntX:"), DetDic("InsPntY:"), DetDic("InsScaleX:")})
         Assert.Equal(NewId.Handle.Value.ToString, DetDic("Handle:"))
         Assert.Equal("WD2CAD_20230101000000", Assert.Single(LinkRefs).Name)
+        Assert.Equal({"WD2CAD_20230101000000", "Drawing Links (1)"}, DelLst)
     End Sub
 
     <Fact>
@@ -175,7 +180,7 @@ Public Class ManageTests
         Dim TstPth As String = TstDir("j10")
         Dim DocFil As String = MakeDocx(Path.Combine(TstPth, "spec.docx"), "Title")
         File.SetLastWriteTime(DocFil, #3/1/2024 10:00:00 AM#)
-        Dim OldDwg As String = SavedDrawing(Path.Combine(TstPth, "old.dwg"), DocFil, #3/1/2024 9:00:00 AM#)
+        Dim OldDwg As String = SavedDrawing(Path.Combine(TstPth, "old.dwg"), DocFil, #3/1/2024 9:00:00 AM#, True)
         Dim CurDwg As String = SavedDrawing(Path.Combine(TstPth, "current.dwg"), DocFil, #3/1/2024 10:00:00 AM#)
         Dim LstFil As String = Path.Combine(TstPth, "list.txt")
         File.WriteAllLines(LstFil, {"old.dwg", "", "current.dwg"})
@@ -275,18 +280,28 @@ Public Class ManageTests
 #Region " Helpers "
 
     ''' <summary>
-    ''' A drawing saved as DwgFil holding one link to DocFil stored at OrgDat, its file dated
-    ''' 1 Jan 2020 (so a later save shows).
+    ''' A drawing saved as DwgFil holding one link to DocFil stored at OrgDat (after a table when
+    ''' AddTbl), its file dated 1 Jan 2020 (so a later save shows).
     ''' </summary>
-    Private Function SavedDrawing(DwgFil As String, DocFil As String, OrgDat As Date) As String
+    Private Function SavedDrawing(DwgFil As String, DocFil As String, OrgDat As Date, Optional AddTbl As Boolean = False) As String
         NewDrawing()
+        If AddTbl Then
+            Dim Dbs As Database = Acad.DocumentManager.MdiActiveDocument.Database
+            Using Trn As Transaction = Dbs.TransactionManager.StartTransaction
+                Dim CadTbl As New Table
+                CadTbl.SetSize(1, 1)
+                CType(Trn.GetObject(Dbs.CurrentSpaceId, OpenMode.ForWrite), BlockTableRecord).AppendEntity(CadTbl)
+                Trn.AddNewlyCreatedDBObject(CadTbl, True)
+                Trn.Commit()
+            End Using
+        End If
         AddLink("WD2CAD_" & GenDateTime.DateTimeKey(OrgDat), DocFil, OrgDat, Point3d.Origin, 1)
         Acad.DocumentManager.MdiActiveDocument.Database.SaveAs(DwgFil, DwgVersion.Current)
         File.SetLastWriteTime(DwgFil, #1/1/2020#)
         Return DwgFil
     End Function
 
-    ''' <summary>The Data folder beside wd2cad.dll (the styles).</summary>
+    ''' <summary>The Data folder beside WD2CAD.dll (the styles).</summary>
     Private Function DataDir() As String
         Return Path.Combine(Path.GetDirectoryName(GetType(PriStyleMan).Assembly.Location), "Data")
     End Function

@@ -157,13 +157,13 @@ Public Module TstSupport
 #Region " Drawing "
 
     ''' <summary>
-    ''' A link made with WDNEW from the document's first two paragraphs, inserted at InsPnt
-    ''' ("x,y") at scale 2 with the document saved; its handle.
+    ''' A link made with WDNEW from the document's paragraphs ParRng (the first two), inserted
+    ''' at InsPnt ("x,y") at scale 2 with the document saved; its handle.
     ''' </summary>
-    Public Function NewLink(DocFil As String, InsPnt As String) As String
+    Public Function NewLink(DocFil As String, InsPnt As String, Optional ParRng As String = "1-2") As String
         ' Block names are keyed by the second.
         Threading.Thread.Sleep(1000)
-        OpenInWord(DocFil & ":1-2")
+        OpenInWord(DocFil & ":" & ParRng)
         RegPutValue("WD2CAD", "Defaults", "RtfDrv", "RichTextBox")
         Answer(InsPnt)
         OnDialog(Of PriCreateNew)(Sub(F)

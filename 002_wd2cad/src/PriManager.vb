@@ -144,6 +144,7 @@ Public Class PriManager
 
             ' Redraws the view so the erased block disappears at once.
             SupExtEditor.ActEdt.UpdateScreen()
+            LnkGrd.Rows.RemoveAt(LnkGrd.CurrentCell.RowIndex)
         End If
 
         LnkFrm.Text = "Drawing Links (" + LnkGrd.RowCount.ToString + ")"

@@ -669,6 +669,8 @@ Namespace Autodesk.AutoCAD.DatabaseServices
             If Db Is Nothing Then Throw New AcEx(ErrorStatus.NotInDatabase)
             Dim Id As ObjectId = Db.AddObj(entity, Me)
             Ents.Add(Id.Hnd)
+            ' A table draws through an anonymous block of its own, as in AutoCAD.
+            If TypeOf entity Is Table Then CType(entity, Table).BtrId = CType(Db.Objs(Database.BlkTblHnd), BlockTable).Add(New BlockTableRecord With {.Name = "*T" & Id.Hnd})
             Return Id
         End Function
         ' The entities not erased.

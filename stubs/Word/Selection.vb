@@ -141,18 +141,14 @@ Namespace Word
             Dim FntLst As New List(Of String)
             Dim ColLst As New List(Of String)
             Dim BodTxt As New StringBuilder
-            Dim ParEnd As Boolean = False
             For Each BodElm In Doc.Body.ChildElements
+                ' Each selected paragraph ends with its mark, the last too, as Word writes it.
                 If TypeOf BodElm Is W.Paragraph AndAlso SelPar.Contains(BodElm) Then
-                    If ParEnd Then BodTxt.Append("\par" & vbCrLf)
-                    BodTxt.Append("\pard" & RtfPar(BodElm, FntLst, ColLst))
-                    ParEnd = True
+                    BodTxt.Append("\pard" & RtfPar(BodElm, FntLst, ColLst) & "\par" & vbCrLf)
                 ElseIf TypeOf BodElm Is W.Table Then
                     Dim TblInd As Integer = CInt(Table.TblIndent(BodElm) * 20)
                     For Each TblRow In BodElm.Elements(Of W.TableRow)()
                         If Not TblRow.Descendants(Of W.Paragraph)().Any(Function(P) SelPar.Contains(P)) Then Continue For
-                        If ParEnd Then BodTxt.Append("\par" & vbCrLf)
-                        ParEnd = False
                         BodTxt.Append("\trowd\trleft" & TblInd)
                         Dim CelPos As Integer = TblInd
                         For Each TblCel In TblRow.Elements(Of W.TableCell)()
