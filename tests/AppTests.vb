@@ -1,6 +1,8 @@
 Imports System.IO
 Imports Microsoft.Win32
 Imports Xunit
+Imports Autodesk.AutoCAD.DatabaseServices
+Imports Acad = Autodesk.AutoCAD.ApplicationServices.Core.Application
 
 ''' <summary>
 ''' The application's own jobs: loading (the licence check and what lies behind it), the About
@@ -23,19 +25,35 @@ Public Class AppTests
         Answer("")
         Assert.True(Autodesk.AutoCAD.AcadConsole.RunCommand("WDUPDATE"))
 
-        ' Behind the check: a drawing opens while UpdOpn is on and its document has changed.
+        ' Behind the check: the hookup runs with no drawing open, then the drawing opens while
+        ' another is active, UpdOpn on and its document changed.
         Dim AppKey As String = ProductKeyFull(ActEdt()) & "\Applications\WD2CAD"
         Registry.CurrentUser.DeleteSubKeyTree(AppKey, False)
         RegPutValue("WD2CAD", "Defaults", "UpdOpn", True)
         RegPutValue("WD2CAD", "Defaults", "DelTim", "0")
         Dim OldRec() As String = LinkRecord(LinkRefs()(0))
+        Dim DwgFil As String = Path.ChangeExtension(DocFil, ".dwg")
+        Acad.DocumentManager.MdiActiveDocument.Database.SaveAs(DwgFil, DwgVersion.Current)
         File.SetLastWriteTime(DocFil, Now.AddMinutes(5))
-        ' A second load hooks up again and finds the partial menu loaded.
-        For Each App As AppStartup In {New AppStartup, New AppStartup}
+        Dim AppLst() As AppStartup = {New AppStartup, New AppStartup}
+        For Each App As AppStartup In AppLst
             OnDialog(Of AppAbout)(Sub(F) F.Close())
             Assert.Throws(Of Autodesk.AutoCAD.Runtime.Exception)(Sub() App.Initialize())
-            App.DocCreated(Nothing, Nothing)
         Next
+        Acad.DocumentManager.MdiActiveDocument = Nothing
+        AppLst(0).DelayedHookup()
+        ' The second load hooks up on the drawing's opening and finds the partial menu loaded.
+        Acad.DocumentManager.MdiActiveDocument = Acad.DocumentManager.Add("")
+        For Each App As AppStartup In AppLst
+            AddHandler Acad.DocumentManager.DocumentCreated, AddressOf App.DocCreated
+        Next
+        Try
+            Acad.DocumentManager.Open(DwgFil, False)
+        Finally
+            For Each App As AppStartup In AppLst
+                RemoveHandler Acad.DocumentManager.DocumentCreated, AddressOf App.DocCreated
+            Next
+        End Try
 
         Dim DllDir As String = Path.GetDirectoryName(GetType(AppCommands).Assembly.Location) & "\"
         Using Key As RegistryKey = Registry.CurrentUser.OpenSubKey(AppKey)
@@ -46,6 +64,8 @@ Public Class AppTests
         Assert.Equal({"WD2CAD"}, MnuGrp.Select(Function(G) CStr(G.Name)))
         Assert.DoesNotContain("Unable to load customization file", Printed())
         Assert.Contains("DS> AlreMex WD2CAD 2.1 (" & IntPtr.Size * 8 & "bit) Loaded", Printed())
+        ' The host's version as the load compares it: 25.1, minor version in tenths.
+        Assert.Equal(25.1F, VersionNum())
         Dim NewRec() As String = LinkRecord(LinkRefs()(0))
         Assert.Contains("DS> Processing (" & NewRec(3) & ") of (" & DocFil & ")", Printed())
         Assert.NotEqual(OldRec(4), NewRec(4))

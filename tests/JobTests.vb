@@ -28,6 +28,25 @@ Public Class JobTests
         Dim WrdApp As Object = OpenInWord(DocFil)
         WrdApp.ActiveDocument.Bookmarks(Bkr.Name).Select()
         Assert.Equal(3, WrdApp.Selection.Paragraphs.Count)
+
+        ' An all-caps selection is upper-cased with its formatting kept.
+        NewLink(MakeDocx(Path.Combine(Path.GetDirectoryName(DocFil), "caps.docx"), "*^Title", "^body"), "0,0")
+        Dim CapTxt As List(Of String) = BlockText(LinkRefs().Last, True)
+        Assert.Equal({"TITLE", "BODY"}, BlockText(LinkRefs().Last))
+        Assert.Contains("|b1|", CapTxt(0))
+        Assert.Contains("|b0|", CapTxt(1))
+
+        ' Word has no document open: an error is shown and no link is made (a second later, as
+        ' block names are keyed by the second).
+        OpenInWord()
+        Threading.Thread.Sleep(1000)
+        OnDialog(Of PriCreateNew)(Sub(F) Later(F, Sub()
+                                                     Click(F, "Accept")
+                                                     F.Close()
+                                                 End Sub))
+        Command("WDNEW")
+        Assert.Contains("Microsoft Word does not appear to be ready.", MsgLst)
+        Assert.Equal(2, LinkRefs().Count)
     End Sub
 
 End Class

@@ -74,14 +74,19 @@ Public Class LinkTests
 
         Dim ShoTxt() As String = Nothing
         Answer(Hnd)
-        OnDialog(Of PriProperties)(Sub(F)
-                                       ShoTxt = {Ctl(F, "PrcFil").Text, Ctl(F, "PrcAra").Text, Ctl(F, "StyLst").Text, Ctl(F, "SclFac").Text}
-                                       Ctl(F, "SclFac").Text = "3"
-                                       Click(F, "Accept")
-                                   End Sub)
+        OnDialog(Of PriProperties)(Sub(F) Later(F, Sub()
+                                                      ShoTxt = {Ctl(F, "PrcFil").Text, Ctl(F, "PrcAra").Text, Ctl(F, "StyLst").Text, Ctl(F, "SclFac").Text}
+                                                      Ctl(F, "SclFac").Text = "3"
+                                                      ' A file that does not exist is refused, the corrected one taken.
+                                                      Ctl(F, "PrcFil").Text = DocFil & ".gone"
+                                                      Click(F, "Accept")
+                                                      Ctl(F, "PrcFil").Text = DocFil
+                                                      Click(F, "Accept")
+                                                  End Sub))
         Command("WDPROPS")
 
         Assert.Equal({DocFil, BlkNam, "!defaults", "2.000000"}, ShoTxt)
+        Assert.Equal({"Designated File Does Not Exist! "}, MsgLst)
         Dim Bkr As BlockReference = Link(Hnd)
         Assert.Equal(3.0, Bkr.ScaleFactors.X)
         Dim LnkRec() As String = LinkRecord(Bkr)

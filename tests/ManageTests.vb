@@ -182,8 +182,9 @@ Public Class ManageTests
         File.SetLastWriteTime(DocFil, #3/1/2024 10:00:00 AM#)
         Dim OldDwg As String = SavedDrawing(Path.Combine(TstPth, "old.dwg"), DocFil, #3/1/2024 9:00:00 AM#, True)
         Dim CurDwg As String = SavedDrawing(Path.Combine(TstPth, "current.dwg"), DocFil, #3/1/2024 10:00:00 AM#)
+        Dim LstDwg As String = SavedDrawing(Path.Combine(TstPth, "lost.dwg"), DocFil, #3/1/2024 9:00:00 AM#)
         Dim LstFil As String = Path.Combine(TstPth, "list.txt")
-        File.WriteAllLines(LstFil, {"old.dwg", "", "current.dwg"})
+        File.WriteAllLines(LstFil, {"old.dwg", "", "current.dwg", "lost.dwg"})
         Dim SavFil As String = Path.Combine(TstPth, "saved.txt")
         NewDrawing()
 
@@ -198,17 +199,22 @@ Public Class ManageTests
                                       ResTxt.AddRange(CType(Ctl(F, "ResLst"), CheckedListBox).CheckedItems.Cast(Of String))
                                       Click(F, "CpyClp")
                                       ClpTxt = Clipboard.GetText
+                                      ' lost.dwg is gone before the update: it is reported, the others go on.
+                                      File.Delete(LstDwg)
                                       Click(F, "UpdRes")
+                                      SrcTxt.Add(F.Cursor.ToString)
                                       F.Close()
                                   End Sub)
         Command("WDDWGUPDATE")
 
         ' A name without a folder is taken in the list file's folder, joined with "\"; the list is
         ' sorted and only the drawing whose document is newer is found.
-        Assert.Equal({TstPth & "\current.dwg", TstPth & "\old.dwg"}, SrcTxt)
-        Assert.Equal(SrcTxt, File.ReadAllLines(SavFil))
-        Assert.Equal({TstPth & "\old.dwg"}, ResTxt)
-        Assert.Equal(TstPth & "\old.dwg", ClpTxt)
+        Dim DwgLst() As String = {TstPth & "\current.dwg", TstPth & "\lost.dwg", TstPth & "\old.dwg"}
+        Assert.Equal(DwgLst.Append(Cursors.Default.ToString), SrcTxt)
+        Assert.Equal(DwgLst, File.ReadAllLines(SavFil))
+        Assert.Equal(DwgLst.Skip(1), ResTxt)
+        Assert.Equal(DwgLst(1) & vbCrLf & DwgLst(2), ClpTxt)
+        Assert.Contains("[lost.dwg] Update Failed!", Printed())
         Assert.True(File.GetLastWriteTime(OldDwg) > #1/1/2020#)
         Assert.Equal(#1/1/2020#, File.GetLastWriteTime(CurDwg))
     End Sub
@@ -217,6 +223,7 @@ Public Class ManageTests
     Public Sub DwgUpdateScansSubfoldersReportsNonDrawingsAndSkipsMissingDocuments()
         Dim TstPth As String = TstDir("dwgscan")
         File.WriteAllText(Path.Combine(TstPth, "notes.dwg"), "not a drawing")
+        File.WriteAllText(Path.Combine(TstPth, "damaged.dwg"), "AC1032" & vbLf & "damaged")
         Directory.CreateDirectory(Path.Combine(TstPth, "sub"))
         SavedDrawing(Path.Combine(TstPth, "sub", "lost.dwg"), Path.Combine(TstPth, "gone.docx"), #3/1/2024#)
         NewDrawing()
@@ -231,13 +238,17 @@ Public Class ManageTests
                                                                                        End Sub)
                                       Click(F, "AddFol")
                                       SrcTxt.AddRange(CType(Ctl(F, "SrcLst"), ListBox).Items.Cast(Of String))
+                                      ' The list is cleared while the first drawing is scanned.
+                                      AddHandler Ctl(F, "PrcFrm").TextChanged, Sub() If Ctl(F, "PrcFrm").Text.Contains("damaged") Then Click(F, "AddClr")
                                       Click(F, "StaStp")
+                                      SrcTxt.Add(CType(Ctl(F, "SrcLst"), ListBox).Items.Count.ToString)
                                       ResCnt = CType(Ctl(F, "ResLst"), CheckedListBox).Items.Count
                                       F.Close()
                                   End Sub)
         Command("WDDWGUPDATE")
 
-        Assert.Equal({Path.Combine(TstPth, "notes.dwg"), Path.Combine(TstPth, "sub", "lost.dwg")}, SrcTxt)
+        Assert.Equal({Path.Combine(TstPth, "damaged.dwg"), Path.Combine(TstPth, "notes.dwg"), Path.Combine(TstPth, "sub", "lost.dwg"), "0"}, SrcTxt)
+        Assert.Contains("[damaged.dwg] Error Reading Drawing!", Printed())
         Assert.Contains("[notes.dwg] Incompatible Drawing!", Printed())
         Assert.Equal(0, ResCnt)
     End Sub

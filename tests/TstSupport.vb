@@ -72,6 +72,21 @@ Public Module TstSupport
         Next
     End Sub
 
+    ''' <summary>
+    ''' Runs Act on Frm after the timer's turn, so the message boxes it opens are closed too; a
+    ''' failed answer closes its dialog.
+    ''' </summary>
+    Public Sub Later(Frm As Form, Act As Action)
+        Frm.BeginInvoke(Sub()
+                            Try
+                                Act()
+                            Catch ex As Exception
+                                MsgLst.Add(ex.Message)
+                                Frm.Close()
+                            End Try
+                        End Sub)
+    End Sub
+
     ''' <summary>Lets the timer and the shown forms run until Done or the time is up.</summary>
     Public Sub WaitFor(Done As Func(Of Boolean), Optional MaxSec As Integer = 20)
         Dim EndTim As Date = Now.AddSeconds(MaxSec)
@@ -108,14 +123,16 @@ Public Module TstSupport
 #Region " Word documents "
 
     ''' <summary>
-    ''' Writes a .docx of one paragraph a line; a line starting with "*" is bold, "^" all caps.
+    ''' Writes a .docx of one paragraph a line; a line starting with "*" is bold, "^" (after "*" too)
+    ''' all caps.
     ''' </summary>
     Public Function MakeDocx(FilNam As String, ParamArray ParLst() As String) As String
         Dim BdyXml As New Text.StringBuilder
         For Each ParTxt As String In ParLst
             Dim RunPrp As String = ""
-            If ParTxt.StartsWith("*") Then RunPrp = "<w:rPr><w:b/></w:rPr>" : ParTxt = ParTxt.Substring(1)
-            If ParTxt.StartsWith("^") Then RunPrp = "<w:rPr><w:caps/></w:rPr>" : ParTxt = ParTxt.Substring(1)
+            If ParTxt.StartsWith("*") Then RunPrp = "<w:b/>" : ParTxt = ParTxt.Substring(1)
+            If ParTxt.StartsWith("^") Then RunPrp &= "<w:caps/>" : ParTxt = ParTxt.Substring(1)
+            If RunPrp <> "" Then RunPrp = "<w:rPr>" & RunPrp & "</w:rPr>"
             BdyXml.Append("<w:p><w:r>" & RunPrp & "<w:t xml:space=""preserve"">" & Security.SecurityElement.Escape(ParTxt) & "</w:t></w:r></w:p>")
         Next
         File.Delete(FilNam)
@@ -198,14 +215,14 @@ Public Module TstSupport
         Return Bkr.GetXDataForApplication("DSTP_WD2CAD").AsArray.Select(Function(T) CStr(T.Value)).ToArray
     End Function
 
-    ''' <summary>The MText contents of a block definition, in order.</summary>
-    Public Function BlockText(Bkr As BlockReference) As List(Of String)
+    ''' <summary>The MText text (with its codes when WthCod) of a block definition, in order.</summary>
+    Public Function BlockText(Bkr As BlockReference, Optional WthCod As Boolean = False) As List(Of String)
         Dim TxtLst As New List(Of String)
         Using Trn As Transaction = Bkr.Database.TransactionManager.StartTransaction
             Dim Btr As BlockTableRecord = Trn.GetObject(Bkr.BlockTableRecord, OpenMode.ForRead)
             For Each EntId As ObjectId In Btr
                 Dim Ent As DBObject = Trn.GetObject(EntId, OpenMode.ForRead)
-                If TypeOf Ent Is MText Then TxtLst.Add(DirectCast(Ent, MText).Text)
+                If TypeOf Ent Is MText Then TxtLst.Add(If(WthCod, DirectCast(Ent, MText).Contents, DirectCast(Ent, MText).Text))
             Next
             Trn.Commit()
         End Using

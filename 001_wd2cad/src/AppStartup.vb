@@ -83,6 +83,9 @@ Public Class AppStartup
     End Sub
 
     Public Sub DocCreated(sender As Object, e As Autodesk.AutoCAD.ApplicationServices.DocumentCollectionEventArgs)
+        ' The created drawing is made active first, so CheckUpdate works on it and not on the one
+        ' that was active before.
+        Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument = e.Document
         CheckUpdate()
     End Sub
 
@@ -116,25 +119,28 @@ Public Class AppStartup
                 ' Under a debugger the autoload entry is left alone. No DESCRIPTION value means no
                 ' entry yet, so the whole key is written. Registry value names ignore case.
                 If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" & Regname, "Description", Nothing) = Nothing Then
-                    Dim app = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(Regname)
-                    app.SetValue("DESCRIPTION", Descript, Microsoft.Win32.RegistryValueKind.String)
-                    app.SetValue("LOADER", AssmLib, Microsoft.Win32.RegistryValueKind.String)
-                    app.SetValue("LOADCTRLS", 2, Microsoft.Win32.RegistryValueKind.DWord)
-                    app.SetValue("MANAGED", 1, Microsoft.Win32.RegistryValueKind.DWord)
-                    Dim Reply As String = vbCr & "*** " & ProdName & " Registered for Autoloading ***" & vbCrLf
-                    Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument _
-                                    .Editor.WriteMessage(Reply)
-                Else
-                    Dim app = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Regname, True)
-                    ' Paths are compared without case, and LOADER is rewritten only when the
-                    ' assembly now loads from another location, so a moved install keeps
-                    ' autoloading.
-                    If app.GetValue("LOADER").ToString.ToUpper <> AssmLib.ToUpper Then
+                    Using app = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(Regname)
+                        app.SetValue("DESCRIPTION", Descript, Microsoft.Win32.RegistryValueKind.String)
                         app.SetValue("LOADER", AssmLib, Microsoft.Win32.RegistryValueKind.String)
-                        Dim Reply As String = vbCr & "*** " & ProdName & " Autoloading Registration Updated ***" & vbCrLf
-                        Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument _
-                                   .Editor.WriteMessage(Reply)
-                    End If
+                        app.SetValue("LOADCTRLS", 2, Microsoft.Win32.RegistryValueKind.DWord)
+                        app.SetValue("MANAGED", 1, Microsoft.Win32.RegistryValueKind.DWord)
+                    End Using
+                    Dim Reply As String = vbCr & "*** " & ProdName & " Registered for Autoloading ***" & vbCrLf
+                    ' With no drawing open there is no command line to tell.
+                    Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument _
+                                    ?.Editor.WriteMessage(Reply)
+                Else
+                    Using app = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Regname, True)
+                        ' Paths are compared without case, and LOADER is rewritten only when the
+                        ' assembly now loads from another location, so a moved install keeps
+                        ' autoloading.
+                        If app.GetValue("LOADER").ToString.ToUpper <> AssmLib.ToUpper Then
+                            app.SetValue("LOADER", AssmLib, Microsoft.Win32.RegistryValueKind.String)
+                            Dim Reply As String = vbCr & "*** " & ProdName & " Autoloading Registration Updated ***" & vbCrLf
+                            Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument _
+                                       ?.Editor.WriteMessage(Reply)
+                        End If
+                    End Using
                 End If
             End If
 
@@ -184,7 +190,7 @@ Public Class AppStartup
         DelayedHookup()
 
         ' Update Drawing 
-        If Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Database IsNot Nothing AndAlso RegGetValue("WD2CAD", "Defaults", "UpdOpn", True) Then
+        If Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument?.Database IsNot Nothing AndAlso RegGetValue("WD2CAD", "Defaults", "UpdOpn", True) Then
             ' True selects every linked block without prompting the user.
             UpdateDrawing(True)
         End If

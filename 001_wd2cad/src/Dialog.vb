@@ -15,9 +15,9 @@ Public Class RichEditEx
             'Load Msftedit.dll so that the Richedit 5.0 window classes are available
             ModHnd = UnsafeNativeMethods.LoadLibrary("Msftedit.dll")
 
-            ' On a nonzero error code the class name is left alone and the control stays a
+            ' When the library does not load the class name is left alone and the control stays a
             ' standard RichTextBox.
-            If System.Runtime.InteropServices.Marshal.GetLastWin32Error() = 0 Then
+            If ModHnd <> IntPtr.Zero Then
                 'Richedit 5.0 unicode classname is "RICHEDIT50W" and Richedit 5.0 ansi classname is "RICHEDIT50A"
                 If System.Runtime.InteropServices.Marshal.SystemDefaultCharSize = 1 Then
                     ' Windows matches window class names without regard to case, so these

@@ -31,8 +31,8 @@ Public Class PriCreateNew
 
         Dim NewLnk As ObjectId = ObjectId.Null
 
-        ' This transaction is committed on both the success and error paths, so the block
-        ' definition added by BlockAdd is kept either way.
+        ' This transaction is committed on both the success and error paths; on the error path the
+        ' block definition added by BlockAdd is erased first.
         Using TRN As Transaction = ActDbs.TransactionManager.StartTransaction()
 
             '  Get Selections from Dialog
@@ -63,8 +63,12 @@ Public Class PriCreateNew
                             If SavFil.Checked Then
                                 WRD.SaveFile()
                             End If
+                        Else
+                            ErrMsg = "The Word selection could not be read into the block."
                         End If
                         Cursor = Cursors.Default
+                    Else
+                        ErrMsg = "Microsoft Word does not appear to be ready."
                     End If
                     RefDat = WRD.GetDateTime(RefDoc)
                 Else
@@ -150,6 +154,7 @@ Public Class PriCreateNew
 
             Else  'error display
 
+                LnkBlk.GetObject(OpenMode.ForWrite).Erase()
                 MsgBox(ErrMsg, MsgBoxStyle.Exclamation, "WD2CAD Error")
 
             End If
@@ -378,6 +383,7 @@ Public Class PriCreateNew
                         If UseNam.IsValid Then
                             ConFil.Text = UseNam
                         Else
+                            ConFil.Text = WRD.FileName()
                             UseRel = False
                         End If
                     Else

@@ -48,14 +48,15 @@ Public Class WordComDriver : Implements IDisposable
             NewMet.Height *= VerScl
         Else
             ' Rotated pictures are inserted as a floating shape so Rotation can be set, then
-            ' converted inline. Scaling is applied after the conversion.
+            ' converted inline. Scaling is applied to the inline shape the conversion returns, as
+            ' the floating one is gone.
             Dim NewShp As Object = _WrdApp.ActiveDocument.Shapes.AddPicture(FilNam, False, True, , , , , SelRng)
             With NewShp
                 .AlternativeText = Prefix(ActEdt) + "\" + FullName(ActEdt)
                 .Rotation = RotAng
-                .ConvertToInlineShape()
-                .Width *= HorScl
-                .Height *= VerScl
+                Dim NewMet As Object = .ConvertToInlineShape()
+                NewMet.Width *= HorScl
+                NewMet.Height *= VerScl
             End With
         End If
         _WrdApp.ScreenUpdating = True
@@ -217,10 +218,12 @@ Public Class WordComDriver : Implements IDisposable
                 Using RchTxt As New System.Windows.Forms.RichTextBox
                     RchTxt.LoadFile(TxtFil)
                     ' When the Word selection is all caps, the box text is upper-cased before it
-                    ' is split into lines.
+                    ' is split into lines, a letter at a time so its formatting stays.
                     If _WrdApp.Selection.Range.Font.AllCaps = True Then
-                        RchTxt.SelectAll()
-                        RchTxt.Text = RchTxt.Text.ToUpper
+                        For I As Int32 = 0 To RchTxt.TextLength - 1 Step 1
+                            RchTxt.Select(I, 1)
+                            If RchTxt.SelectedText <> RchTxt.SelectedText.ToUpper Then RchTxt.SelectedText = RchTxt.SelectedText.ToUpper
+                        Next
                     End If
                     If RchTxt.TextLength > 0 Then
                         Dim Ln0 As Int32 = 0
@@ -245,8 +248,10 @@ Public Class WordComDriver : Implements IDisposable
                 Using RchTxt As New RichEditEx
                     RchTxt.LoadFile(TxtFil)
                     If _WrdApp.Selection.Range.Font.AllCaps = True Then
-                        RchTxt.SelectAll()
-                        RchTxt.Text = RchTxt.Text.ToUpper
+                        For I As Int32 = 0 To RchTxt.TextLength - 1 Step 1
+                            RchTxt.Select(I, 1)
+                            If RchTxt.SelectedText <> RchTxt.SelectedText.ToUpper Then RchTxt.SelectedText = RchTxt.SelectedText.ToUpper
+                        Next
                     End If
                     If RchTxt.TextLength > 0 Then
                         Dim Ln0 As Int32 = 0
@@ -272,6 +277,8 @@ Public Class WordComDriver : Implements IDisposable
             EmptyContents(BlkRcd, Nothing)
             Dim ItmNdx As Int32 = 0
             Dim TblNdx As Int32 = 0
+            ' The selection's own tables, taken before cells are selected below.
+            Dim SelTbl As Object = _WrdApp.Selection.Range.Tables
             Do While ItmNdx < WrkLst.Count
                 Dim ItmStr As String = WrkLst(ItmNdx)
                 ' Consecutive lines containing "\cell" form one table run, and SrcEnd is its last
@@ -291,10 +298,10 @@ Public Class WordComDriver : Implements IDisposable
                     Next
                     If SrcEnd > -1 Then
                         TxtPos -= LinSpc
-                        ' TblNdx counts table runs from 1 and picks the active document's table at
-                        ' that position, so the nth run maps to the document's nth table.
+                        ' TblNdx counts table runs from 1 and picks the selection's table at that
+                        ' position, so the nth run maps to the selection's nth table.
                         TblNdx += 1
-                        Dim CurTbl As Object = _WrdApp.ActiveDocument.Tables(TblNdx)
+                        Dim CurTbl As Object = SelTbl(TblNdx)
                         Dim RowCnt As Int32 = CurTbl.Rows.Count
                         Dim ColCnt As Int32 = CurTbl.Columns.Count
                         Dim ColWdt As New List(Of Double)
@@ -371,6 +378,8 @@ Public Class WordComDriver : Implements IDisposable
                                                 Dim CelRow1 As Int32 = _WrdApp.Selection.Information(14)
                                                 Dim CelCol0 As Int32 = Math.Max(C, Clx)
                                                 Dim CelCol1 As Int32 = Math.Max(C, Clx)
+                                                ' The text goes to the first free column.
+                                                Clz = CelCol0
                                                 Dim CelWdt As Single = WrdCel.Width
                                                 ' A Word cell wider than its column spans several
                                                 ' columns. Column widths are subtracted from the
@@ -379,7 +388,7 @@ Public Class WordComDriver : Implements IDisposable
                                                 ' columns 50, 50, 50, starting at column 1, ends at
                                                 ' column 3, so columns 1 to 3 are merged and the
                                                 ' text goes to column 1.
-                                                If CelWdt > ColWdt(C - 1) Then
+                                                If CelWdt > ColWdt(CelCol0 - 1) Then
                                                     For X As Int32 = CelCol0 To ColCnt Step 1
                                                         CelWdt -= ColWdt(X - 1)
                                                         If FuzzEqual(CelWdt, 0, 0.01) Then
@@ -425,29 +434,29 @@ Public Class WordComDriver : Implements IDisposable
                                                 Case 0
                                                     Select Case VrtAln
                                                         Case 0, 2
-                                                            NewTbl.Cells(R - 1, C - 1).Alignment = CellAlignment.TopLeft
+                                                            NewTbl.Cells(R - 1, Clz - 1).Alignment = CellAlignment.TopLeft
                                                         Case 1
-                                                            NewTbl.Cells(R - 1, C - 1).Alignment = CellAlignment.MiddleLeft
+                                                            NewTbl.Cells(R - 1, Clz - 1).Alignment = CellAlignment.MiddleLeft
                                                         Case 3
-                                                            NewTbl.Cells(R - 1, C - 1).Alignment = CellAlignment.BottomLeft
+                                                            NewTbl.Cells(R - 1, Clz - 1).Alignment = CellAlignment.BottomLeft
                                                     End Select
                                                 Case 1
                                                     Select Case VrtAln
                                                         Case 0, 2
-                                                            NewTbl.Cells(R - 1, C - 1).Alignment = CellAlignment.TopCenter
+                                                            NewTbl.Cells(R - 1, Clz - 1).Alignment = CellAlignment.TopCenter
                                                         Case 1
-                                                            NewTbl.Cells(R - 1, C - 1).Alignment = CellAlignment.MiddleCenter
+                                                            NewTbl.Cells(R - 1, Clz - 1).Alignment = CellAlignment.MiddleCenter
                                                         Case 3
-                                                            NewTbl.Cells(R - 1, C - 1).Alignment = CellAlignment.BottomCenter
+                                                            NewTbl.Cells(R - 1, Clz - 1).Alignment = CellAlignment.BottomCenter
                                                     End Select
                                                 Case 2
                                                     Select Case VrtAln
                                                         Case 0, 2
-                                                            NewTbl.Cells(R - 1, C - 1).Alignment = CellAlignment.TopRight
+                                                            NewTbl.Cells(R - 1, Clz - 1).Alignment = CellAlignment.TopRight
                                                         Case 1
-                                                            NewTbl.Cells(R - 1, C - 1).Alignment = CellAlignment.MiddleRight
+                                                            NewTbl.Cells(R - 1, Clz - 1).Alignment = CellAlignment.MiddleRight
                                                         Case 3
-                                                            NewTbl.Cells(R - 1, C - 1).Alignment = CellAlignment.BottomRight
+                                                            NewTbl.Cells(R - 1, Clz - 1).Alignment = CellAlignment.BottomRight
                                                     End Select
                                             End Select
                                         End If
@@ -500,13 +509,10 @@ Public Class WordComDriver : Implements IDisposable
                         Dim ImgFil As String = String.Concat(DwgDir, DatTim, ".png")
                         Dim ImgPnt As New Point3d(TxtPosX + ImgInd, TxtPos, 0)
                         WrkImg.Save(ImgFil, FormatByExt("PNG"))
+                        WrkImg.Dispose()
                         Dim NewDef As RasterImageDef = ImageLoad(ActDbs, ImgFil, "")
                         Dim NewImg As RasterImage = BlkRcd.AddImage(NewDef, ImgPnt, ImgScl)
                         NewImg.PositionUpperLeft()
-                        ' The next item continues below the image's lowest point as actually
-                        ' placed.
-                        TxtPos = NewImg.GeometricExtents.MinPoint.Y
-                        TxtPos -= LinSpc * 0.75
                         If WrpCol AndAlso Math.Abs(TxtPos) + NewImg.Height > WrpHgt Then
                             Dim RelPos As New Point3d(PagWid + WrpGap, -TxtPos, 0)
                             Dim DspVct As Matrix3d = Matrix3d.Displacement(New Vector3d(RelPos.X, RelPos.Y, RelPos.Z))
@@ -514,6 +520,10 @@ Public Class WordComDriver : Implements IDisposable
                             TxtPosX += PagWid + WrpGap
                             TxtPos = 0
                         End If
+                        ' The next item continues below the image's lowest point as actually
+                        ' placed.
+                        TxtPos = NewImg.GeometricExtents.MinPoint.Y
+                        TxtPos -= LinSpc * 0.75
                     End If
                     Clipboard.Clear()
                     ItmNdx += 1

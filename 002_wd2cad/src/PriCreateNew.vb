@@ -43,8 +43,12 @@ Public Class PriCreateNew
                         WordApp.BookmarkName = ObjNam
                         If WordApp.SelectionToBlock(BlkIdn) Then
                             If SavFil.Checked Then WordApp.SaveFile()
+                        Else
+                            LcTxt = "The Word selection could not be read into the block."
                         End If
                         Cursor = Cursors.Default
+                    Else
+                        LcTxt = "Microsoft Word does not appear to be ready."
                     End If
                     ' Read after the optional save so the stored time matches the file on disk.
                     ' This runs whenever Word is connected, even if the selection check failed.
@@ -56,8 +60,8 @@ Public Class PriCreateNew
 
             End Using
 
-            ' LcTxt is only filled when Word could not be reached. Every other outcome goes on to
-            ' the insert.
+            ' LcTxt is filled when Word could not be reached, had no selection or the selection could
+            ' not be read. Every other outcome goes on to the insert.
             If IsInvalid(LcTxt) Then
                 ' Setup Insertion
                 Dim CngBlk As BlockTableRecord = BlkIdn.GetObject(OpenMode.ForRead)
@@ -93,7 +97,7 @@ Public Class PriCreateNew
                 ' layout: version, file, bookmark, timestamp, style, scale.
                 Dim XdtTyp As Short() : ReDim XdtTyp(6)
                 Dim XdtVal As String() : ReDim XdtVal(6)
-                XdtTyp(0) = 1001 : XdtVal(0) = "ALVOVEX_WD2CAD"
+                XdtTyp(0) = 1001 : XdtVal(0) = "DSTP_WD2CAD"
                 XdtTyp(1) = 1000 : XdtVal(1) = "2.0"
                 XdtTyp(2) = 1000 : XdtVal(2) = LnkFil
                 ' The same generated name serves as both the block name and the Word bookmark
@@ -117,6 +121,8 @@ Public Class PriCreateNew
                     EchoString(ActEdt, "DS> The linked document should be saved before closing !!!", True)
                 End If
             Else
+                ' The empty block definition is not left behind.
+                BlkIdn.GetObject(OpenMode.ForWrite).Erase()
                 MsgBox(LcTxt, MsgBoxStyle.Exclamation, "WD2CAD Error")
             End If
 
@@ -286,6 +292,7 @@ Public Class PriCreateNew
                         If IsValid(RelNam) Then
                             ConFil.Text = RelNam
                         Else
+                            ConFil.Text = WordApp.FileName
                             UseRel = False
                         End If
                     Else

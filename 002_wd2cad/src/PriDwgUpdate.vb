@@ -144,7 +144,9 @@ Public Class PriDwgUpdate
 
             ActPrc = 0
 
-            For Each CurFil In SrcLst.Items
+            ' A copy is scanned, so Clear or Add clicks handled during the scan leave it whole.
+            Dim SrcArr() As String = SrcLst.Items.Cast(Of String).ToArray
+            For Each CurFil In SrcArr
 
                 DwgFil = CurFil
 
@@ -154,79 +156,85 @@ Public Class PriDwgUpdate
                     PrcFrm.Text = "Processing [" & Path.GetFileName(CurFil) & "]"
                     ' Only process drawing files of a previous version then the one being used
                     If DwgVersInt(CurFil) <= DwgVersMax() Then
-                        ' Read the drawing file into memory
-                        Using CurDwg As New Database(False, True)
-                            Using NewTrn As Transaction = CurDwg.TransactionManager.StartTransaction
-                                ' FileShare.ReadWrite allows reading drawings that are currently
-                                ' open elsewhere.
-                                CurDwg.ReadDwgFile(CurFil, FileShare.ReadWrite, False, Nothing)
-                                Using BlkTbl As BlockTable = CurDwg.BlockTableId.GetObject(OpenMode.ForRead)
-                                    For Each BlkTblId In BlkTbl
-                                        ' Once one linked source is newer, the rest of the drawing
-                                        ' is skipped. The inner Exit For only leaves the entity
-                                        ' loop, so this check ends the outer one.
-                                        If NewDwgVer = True Then Exit For
-                                        Dim BlkTblRec As BlockTableRecord = NewTrn.GetObject(BlkTblId, OpenMode.ForRead)
-                                        ' Only entities placed directly in model or paper space
-                                        ' layouts are examined. References nested inside other
-                                        ' block definitions are not checked.
-                                        If BlkTblRec.IsLayout = True Then
-                                            For Each BlkTblRecId In BlkTblRec
-                                                Dim BlkTblRecObj As Entity = NewTrn.GetObject(BlkTblRecId, OpenMode.ForRead)
-                                                'Check block reference.
-                                                If TypeOf BlkTblRecObj Is BlockReference Then
-                                                    Dim BlkRef As BlockReference = BlkTblRecObj
-                                                    ' Only references whose block definition name starts
-                                                    ' with "WD2CAD_" carry the link data read below.
-                                                    If CType(NewTrn.GetObject(BlkRef.BlockTableRecord, OpenMode.ForRead), BlockTableRecord).Name.StartsWith("WD2CAD_") Then
-                                                        Using CurRes As ResultBuffer = BlkTblRecObj.XData
-                                                            If CurRes IsNot Nothing Then
-                                                                Dim DerRes As New List(Of String)
-                                                                For Each CurTyp As Object In CurRes
-                                                                    Dim TypVal As TypedValue = CType(CurTyp, TypedValue)
-                                                                    DerRes.Add(TypVal.Value.ToString)
-                                                                Next
-                                                                Dim DerDwg As String = ""
-                                                                Dim CurDat As Date
-                                                                ' The XData holds the application name in item 0 and
-                                                                ' a format version in item 1. Version "1.0" keeps
-                                                                ' the insertion date in item 3 and "2.0" keeps it in
-                                                                ' item 4. Any other name or version leaves no source
-                                                                ' path, so the existence check below skips the
-                                                                ' block.
-                                                                Select Case DerRes.Item(0)
-                                                                    Case "DSTP_WD2CAD"
-                                                                        Select Case DerRes.Item(1)
-                                                                            Case "1.0"
-                                                                                DerDwg = DerRes.Item(2)
-                                                                                CurDat = CType(DerRes.Item(3), Date)
-                                                                            Case "2.0"
-                                                                                DerDwg = DerRes.Item(2)
-                                                                                CurDat = CType(DerRes.Item(4), Date)
-                                                                        End Select
-                                                                End Select
-                                                                If File.Exists(DerDwg) Then
-                                                                    Dim DerDat As Date = FileDateTime(DerDwg)
-                                                                    ' DateDiff with "n" counts minute boundaries
-                                                                    ' crossed, not elapsed time. A stored 10:15:50
-                                                                    ' against a source time of 10:16:05 gives 1 and
-                                                                    ' flags the drawing. A stored 10:15:10 against
-                                                                    ' 10:15:55 gives 0 and does not.
-                                                                    If DateDiff("n", CurDat, DerDat) > 0 Then
-                                                                        NewDwgVer = True
-                                                                        Exit For
+                        ' A drawing that cannot be read, or a stored date that does not parse, is
+                        ' reported and the scan goes on.
+                        Try
+                            ' Read the drawing file into memory
+                            Using CurDwg As New Database(False, True)
+                                Using NewTrn As Transaction = CurDwg.TransactionManager.StartTransaction
+                                    ' FileShare.ReadWrite allows reading drawings that are currently
+                                    ' open elsewhere.
+                                    CurDwg.ReadDwgFile(CurFil, FileShare.ReadWrite, False, Nothing)
+                                    Using BlkTbl As BlockTable = CurDwg.BlockTableId.GetObject(OpenMode.ForRead)
+                                        For Each BlkTblId In BlkTbl
+                                            ' Once one linked source is newer, the rest of the drawing
+                                            ' is skipped. The inner Exit For only leaves the entity
+                                            ' loop, so this check ends the outer one.
+                                            If NewDwgVer = True Then Exit For
+                                            Dim BlkTblRec As BlockTableRecord = NewTrn.GetObject(BlkTblId, OpenMode.ForRead)
+                                            ' Only entities placed directly in model or paper space
+                                            ' layouts are examined. References nested inside other
+                                            ' block definitions are not checked.
+                                            If BlkTblRec.IsLayout = True Then
+                                                For Each BlkTblRecId In BlkTblRec
+                                                    Dim BlkTblRecObj As Entity = NewTrn.GetObject(BlkTblRecId, OpenMode.ForRead)
+                                                    'Check block reference.
+                                                    If TypeOf BlkTblRecObj Is BlockReference Then
+                                                        Dim BlkRef As BlockReference = BlkTblRecObj
+                                                        ' Only references whose block definition name starts
+                                                        ' with "WD2CAD_" carry the link data read below.
+                                                        If CType(NewTrn.GetObject(BlkRef.BlockTableRecord, OpenMode.ForRead), BlockTableRecord).Name.StartsWith("WD2CAD_") Then
+                                                            Using CurRes As ResultBuffer = BlkTblRecObj.XData
+                                                                If CurRes IsNot Nothing Then
+                                                                    Dim DerRes As New List(Of String)
+                                                                    For Each CurTyp As Object In CurRes
+                                                                        Dim TypVal As TypedValue = CType(CurTyp, TypedValue)
+                                                                        DerRes.Add(TypVal.Value.ToString)
+                                                                    Next
+                                                                    Dim DerDwg As String = ""
+                                                                    Dim CurDat As Date
+                                                                    ' The XData holds the application name in item 0 and
+                                                                    ' a format version in item 1. Version "1.0" keeps
+                                                                    ' the insertion date in item 3 and "2.0" keeps it in
+                                                                    ' item 4. Any other name or version leaves no source
+                                                                    ' path, so the existence check below skips the
+                                                                    ' block.
+                                                                    Select Case DerRes.Item(0)
+                                                                        Case "DSTP_WD2CAD"
+                                                                            Select Case DerRes.Item(1)
+                                                                                Case "1.0"
+                                                                                    DerDwg = DerRes.Item(2)
+                                                                                    CurDat = CType(DerRes.Item(3), Date)
+                                                                                Case "2.0"
+                                                                                    DerDwg = DerRes.Item(2)
+                                                                                    CurDat = CType(DerRes.Item(4), Date)
+                                                                            End Select
+                                                                    End Select
+                                                                    If File.Exists(DerDwg) Then
+                                                                        Dim DerDat As Date = FileDateTime(DerDwg)
+                                                                        ' DateDiff with "n" counts minute boundaries
+                                                                        ' crossed, not elapsed time. A stored 10:15:50
+                                                                        ' against a source time of 10:16:05 gives 1 and
+                                                                        ' flags the drawing. A stored 10:15:10 against
+                                                                        ' 10:15:55 gives 0 and does not.
+                                                                        If DateDiff("n", CurDat, DerDat) > 0 Then
+                                                                            NewDwgVer = True
+                                                                            Exit For
+                                                                        End If
                                                                     End If
                                                                 End If
-                                                            End If
-                                                        End Using
+                                                            End Using
+                                                        End If
                                                     End If
-                                                End If
-                                            Next
-                                        End If
-                                    Next
+                                                Next
+                                            End If
+                                        Next
+                                    End Using
                                 End Using
                             End Using
-                        End Using
+                        Catch ex As Exception
+                            EchoString(ActEdt, "[" & Path.GetFileName(DwgFil) & "] Error Reading Drawing!", True)
+                        End Try
                     Else
                         EchoString(ActEdt, "[" & Path.GetFileName(DwgFil) & "] Incompatible Drawing!", True)
                     End If
@@ -246,7 +254,7 @@ Public Class PriDwgUpdate
 
                 ' For example, 3 of 8 files gives 37.5, which the conversion rounds to the even
                 ' value 38. 1 of 3 gives 33.
-                Dim ActPct As Short = CType((ActPrc / SrcLst.Items.Count) * 100, Int16)
+                Dim ActPct As Short = CType((ActPrc / SrcArr.Length) * 100, Int16)
 
                 ProBar.Value = ActPct
                 ProLbl.Text = ActPct.ToString & "%"
@@ -369,9 +377,14 @@ Public Class PriDwgUpdate
                     PrcFrm.Text = "Processing [" & CurFil & "]"
 
                     ' Opening through automation and closing with True saves the drawing. The save
-                    ' is what writes the refreshed content back to the file.
-                    Dim NewDoc As Object = ComApp.Documents.Open(CurFil)
-                    NewDoc.Close(True)
+                    ' is what writes the refreshed content back to the file. A drawing that cannot
+                    ' be opened or saved is reported and the others go on.
+                    Try
+                        Dim NewDoc As Object = ComApp.Documents.Open(CurFil)
+                        NewDoc.Close(True)
+                    Catch ex As Exception
+                        EchoString(ActEdt, "[" & Path.GetFileName(CurFil) & "] Update Failed!", True)
+                    End Try
                 End If
                 ' Progress counts every row, checked or not, so it ends at 100 percent.
                 Dim ActPrc As Int16 = CType(((scnVal + 1) / ResLst.Items.Count) * 100, Int16)

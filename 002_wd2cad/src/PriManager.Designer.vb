@@ -385,7 +385,7 @@ Partial Class PriManager
         '
         Me.ShoHlp.BackColor = System.Drawing.SystemColors.Control
         Me.ShoHlp.Cursor = System.Windows.Forms.Cursors.Default
-        Me.ShoHlp.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.ShoHlp.DialogResult = System.Windows.Forms.DialogResult.None
         Me.ShoHlp.Dock = System.Windows.Forms.DockStyle.Fill
         Me.ShoHlp.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!)
         Me.ShoHlp.ForeColor = System.Drawing.SystemColors.ControlText

@@ -13,6 +13,8 @@ Public Class PriProperties
 
    Private IsInit As Boolean = True
    Private FilLnk As LinkDataType = Nothing
+   ' The reference being edited, kept from load, since a failed Accept empties AppPrcLst.
+   Private PrcIdt As ObjectId = ObjectId.Null
 
    Private Sub Accept_Click(sender As Object, e As EventArgs) Handles Accept.Click
 
@@ -32,7 +34,7 @@ Public Class PriProperties
 
          Using ActTrn As Transaction = ActDbs.TransactionManager.StartTransaction
 
-            Dim ActIdt As BlockReference = DirectCast(AppPrcLst.Item(0).GetObject(OpenMode.ForWrite), BlockReference)
+            Dim ActIdt As BlockReference = DirectCast(PrcIdt.GetObject(OpenMode.ForWrite), BlockReference)
             ' The single factor is applied to all three axes, so the object always scales
             ' uniformly.
             ActIdt.ScaleFactors = New Scale3d(SclFac, SclFac, SclFac)
@@ -97,6 +99,7 @@ Public Class PriProperties
          Using ActTrn As Transaction = ActDbs.TransactionManager.StartTransaction
 
             Dim ActIdt As ObjectId = AppPrcLst.Item(0)
+            PrcIdt = ActIdt
             Dim MyCad As BlockReference = DirectCast(ActIdt.GetObject(OpenMode.ForRead), BlockReference)
 
             If XdataGet(MyCad, "DSTP_WD2CAD", Limit, PrvVal) Then

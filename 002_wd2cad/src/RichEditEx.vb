@@ -11,7 +11,7 @@ Public Class RichEditEx
       ' control's window is created with this class name.
       ModHnd = UnsafeNativeMethods.LoadLibrary("Msftedit.dll")
       ' If loading fails, the base RichTextBox class name is kept.
-      If Marshal.GetLastWin32Error = 0 Then
+      If ModHnd <> IntPtr.Zero Then
         If Marshal.SystemDefaultCharSize = 1 Then
           params.ClassName = "RichEdit50A"
         Else

@@ -115,10 +115,11 @@ Namespace Autodesk.AutoCAD.ApplicationServices
             End Get
         End Property
 
+        ' As in AutoCAD, DocumentCreated comes before the new drawing becomes the active one.
         Private Function Made(doc As Document) As Document
             Docs.Add(doc)
-            ActDoc = doc
             RaiseEvent DocumentCreated(Me, New DocumentCollectionEventArgs(doc))
+            ActDoc = doc
             Return doc
         End Function
 

@@ -105,6 +105,12 @@ Namespace Word
             End Get
         End Property
 
+        Public ReadOnly Property Tables As Tables
+            Get
+                Return New Tables(Doc, ParLst)
+            End Get
+        End Property
+
         Public ReadOnly Property ParagraphFormat As ParagraphFormat
             Get
                 Return New ParagraphFormat(ParLst.First)

@@ -74,39 +74,44 @@ Namespace Word
 
     End Class
 
-    ' A floating picture. Once converted, its size is the inline picture's.
+    ' A floating picture. Once converted it is deleted, as in Word: its size is gone with it.
     Public Class Shape
 
         Friend Doc As Document
         Friend FilNam As String
         Friend ShpWid As Single
         Friend ShpHgt As Single
-        Friend InlShp As InlineShape = Nothing
         Public Property AlternativeText As String = ""
         Public Property Rotation As Single
 
         Public Property Width As Single
             Get
-                Return If(InlShp Is Nothing, ShpWid, InlShp.Width)
+                Return Size(ShpWid)
             End Get
             Set(value As Single)
-                If InlShp Is Nothing Then ShpWid = value Else InlShp.Width = value
+                ShpWid = Size(value)
             End Set
         End Property
 
         Public Property Height As Single
             Get
-                Return If(InlShp Is Nothing, ShpHgt, InlShp.Height)
+                Return Size(ShpHgt)
             End Get
             Set(value As Single)
-                If InlShp Is Nothing Then ShpHgt = value Else InlShp.Height = value
+                ShpHgt = Size(value)
             End Set
         End Property
 
+        Private Function Size(value As Single) As Single
+            If Doc Is Nothing Then Throw New COMException("The object has been deleted.")
+            Return value
+        End Function
+
         Public Function ConvertToInlineShape() As InlineShape
-            InlShp = New InlineShape With {.FilNam = FilNam, .AlternativeText = AlternativeText, .Width = ShpWid, .Height = ShpHgt}
+            Dim InlShp As New InlineShape With {.FilNam = FilNam, .AlternativeText = AlternativeText, .Width = ShpWid, .Height = ShpHgt}
             Doc.ShpLst.Remove(Me)
             Doc.InlLst.Add(InlShp)
+            Doc = Nothing
             Return InlShp
         End Function
 

@@ -9,15 +9,19 @@ Namespace Word
     Public Class Tables
 
         Private ReadOnly Doc As Document
+        Private ReadOnly RngPar As List(Of W.Paragraph)
 
-        Friend Sub New(OwnDoc As Document)
+        ' RngLst: a range's paragraphs, whose tables these are; Nothing for the whole document.
+        Friend Sub New(OwnDoc As Document, Optional RngLst As List(Of W.Paragraph) = Nothing)
             Doc = OwnDoc
+            RngPar = RngLst
         End Sub
 
-        ' 1-based, the document's top-level tables.
+        ' 1-based, the top-level tables (of the range: those holding one of its paragraphs).
         Default Public ReadOnly Property Item(Index As Object) As Table
             Get
-                Return New Table(Doc, Doc.Body.Elements(Of W.Table)().ElementAt(CInt(Index) - 1))
+                Dim TblLst = Doc.Body.Elements(Of W.Table)().Where(Function(T) RngPar Is Nothing OrElse RngPar.Any(Function(P) P.Ancestors(Of W.Table)().Contains(T)))
+                Return New Table(Doc, TblLst.ElementAt(CInt(Index) - 1))
             End Get
         End Property
 
