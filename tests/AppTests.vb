@@ -11,7 +11,7 @@ Imports Acad = Autodesk.AutoCAD.ApplicationServices.Core.Application
 Public Class AppTests
 
     <Fact>
-    Public Sub J01_LoadRefusedThenDrawingOpenUpdatesLinks()
+    Public Sub LoadRefusedThenDrawingOpenUpdatesLinks()
         Dim DocFil As String = DrawingWithLink("j01")
         Dim AbtSho As Boolean = False
         OnDialog(Of AppAbout)(Sub(F)
@@ -72,7 +72,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub J02_AboutShowsProductAndActivationIsRefused()
+    Public Sub AboutShowsProductAndActivationIsRefused()
         NewDrawing()
         Dim PrdTxt() As String = Nothing
         Dim StaTxt As String = ""
@@ -115,7 +115,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub J03_DefaultsKeptInRegistry()
+    Public Sub DefaultsKeptInRegistry()
         NewDrawing()
         OnDialog(Of AppDefaults)(Sub(F)
                                      CType(Ctl(F, "UpdOpn"), CheckBox).Checked = False
@@ -142,7 +142,7 @@ Public Class AppTests
     End Sub
 
     <Fact>
-    Public Sub J12_HelpButtonOfEachDialog()
+    Public Sub HelpButtonOfEachDialog()
         DrawingWithLink("j12")
         Dim ClkHlp = Sub(F As Form, BtnNam As String) F.BeginInvoke(Sub()
                                                                         Click(F, BtnNam)
@@ -165,7 +165,7 @@ Public Class AppTests
         Assert.All(HlpFil, Sub(F) Assert.True(File.Exists(F), F))
     End Sub
 
-    ''' <summary>A new drawing with one linked block made by WDNEW (as in J04); its document.</summary>
+    ''' <summary>A new drawing with one linked block made by WDNEW; its document.</summary>
     Private Function DrawingWithLink(DirNam As String) As String
         Dim DocFil As String = MakeDocx(Path.Combine(TstDir(DirNam), "spec.docx"), "Title", "First line")
         NewDrawing()

@@ -9,7 +9,7 @@ Imports Autodesk.AutoCAD.DatabaseServices
 Public Class JobTests
 
     <Fact>
-    Public Sub J04_NewBlockFromWordSelection()
+    Public Sub NewBlockFromWordSelection()
         Dim DocFil As String = MakeDocx(Path.Combine(TstDir("j04"), "spec.docx"), "*Title", "First line", "Last", "Not selected")
         NewDrawing()
         NewLink(DocFil, "5,7", "1-3")

@@ -15,7 +15,7 @@ Public Class LinkTests
 #Region " Jobs "
 
     <Fact>
-    Public Sub J05_UpdateRebuildsChangedLinkSkipsUnchanged()
+    Public Sub UpdateRebuildsChangedLinkSkipsUnchanged()
         SetDefaults(0)
         Dim TstFld As String = TstDir("j05")
         Dim DocA As String = MakeDocx(Path.Combine(TstFld, "spec.docx"), "*Title", "First line", "Second line")
@@ -43,7 +43,7 @@ Public Class LinkTests
     End Sub
 
     <Fact>
-    Public Sub J06_LaunchOpensDocumentAtBookmark()
+    Public Sub LaunchOpensDocumentAtBookmark()
         SetDefaults(0)
         Dim TstFld As String = TstDir("j06")
         Dim DocA As String = MakeDocx(Path.Combine(TstFld, "spec.docx"), "*Title", "First line", "Second line")
@@ -65,7 +65,7 @@ Public Class LinkTests
     End Sub
 
     <Fact>
-    Public Sub J07_PropertiesAcceptRescalesCancelKeeps()
+    Public Sub PropertiesAcceptRescalesCancelKeeps()
         SetDefaults(0)
         Dim DocFil As String = MakeDocx(Path.Combine(TstDir("j07"), "spec.docx"), "*Title", "First line", "Second line")
         NewDrawing()

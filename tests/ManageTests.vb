@@ -6,8 +6,8 @@ Imports Autodesk.AutoCAD.Geometry
 Imports Acad = Autodesk.AutoCAD.ApplicationServices.Core.Application
 
 ''' <summary>
-''' The managing jobs, each run as the user runs it: the Reference Manager (J08), the Style
-''' Manager (J09), the Drawing Update (J10) and the Word export (J11), then the rules they rest on.
+''' The managing jobs, each run as the user runs it: the Reference Manager, the Style
+''' Manager, the Drawing Update and the Word export, then the rules they rest on.
 ''' Dialogs a dialog opens (message boxes, file dialogs, the input and list boxes) are answered
 ''' here by a timer of this class, since TstSupport's is busy while it runs the outer answer.
 ''' </summary>
@@ -19,7 +19,7 @@ Public Class ManageTests
     Private RepMsg As New List(Of String)
 
     <Fact>
-    Public Sub J08_ManagerListsLinksWithDetailsAndDeletes()
+    Public Sub ManagerListsLinksWithDetailsAndDeletes()
         Dim DocFil As String = MakeDocx(Path.Combine(TstDir("j08"), "spec.docx"), "Title")
         File.SetLastWriteTime(DocFil, #3/1/2024 10:00:00 AM#)
         NewDrawing()
@@ -106,9 +106,9 @@ Public Class ManageTests
     End Sub
 
     <Fact>
-    Public Sub J09_StylesShownSavedAndDeleted()
+    Public Sub StylesShownSavedAndDeleted()
         NewDrawing()
-        Dim StyFil As String = Path.Combine(DataDir(), "J09Test.WSS")
+        Dim StyFil As String = Path.Combine(DataDir(), "TestStyle.WSS")
         File.Delete(StyFil)
 
         Dim ShoLst As New List(Of String), SavLst As New List(Of String), KilLst As New List(Of String)
@@ -121,7 +121,7 @@ Public Class ManageTests
                                      Ctl(F, "PagWid").Text = "250.00"
                                      CType(Ctl(F, "WrpCol"), CheckBox).Checked = True
                                      Reply(Function(D) D.Text = "Save Style", Sub(D)
-                                                                                  D.Controls.OfType(Of TextBox).First.Text = "J09Test"
+                                                                                  D.Controls.OfType(Of TextBox).First.Text = "TestStyle"
                                                                                   ClickText(D, "OK")
                                                                               End Sub)
                                      Click(F, "StySaveExt")
@@ -135,9 +135,9 @@ Public Class ManageTests
 
         Assert.Contains("!defaults", ShoLst)
         Assert.Equal("500.00", DefWid)
-        Assert.Contains("J09Test", SavLst)
+        Assert.Contains("TestStyle", SavLst)
         Assert.Equal({"250.00", "True", "6.00"}, {SavDic("PagWid"), SavDic("WrpCol"), SavDic("LinSpc")})
-        Assert.DoesNotContain("J09Test", KilLst)
+        Assert.DoesNotContain("TestStyle", KilLst)
         Assert.False(File.Exists(StyFil))
     End Sub
 
@@ -176,7 +176,7 @@ Public Class ManageTests
     End Sub
 
     <Fact>
-    Public Sub J10_DwgUpdateListsDrawingsWithNewerDocumentsAndSavesThem()
+    Public Sub DwgUpdateListsDrawingsWithNewerDocumentsAndSavesThem()
         Dim TstPth As String = TstDir("j10")
         Dim DocFil As String = MakeDocx(Path.Combine(TstPth, "spec.docx"), "Title")
         File.SetLastWriteTime(DocFil, #3/1/2024 10:00:00 AM#)
@@ -254,7 +254,7 @@ Public Class ManageTests
     End Sub
 
     <Fact>
-    Public Sub J11_ExportSelectedTextToWordAsPicture()
+    Public Sub ExportSelectedTextToWordAsPicture()
         Dim DocFil As String = MakeDocx(Path.Combine(TstDir("j11"), "spec.docx"), "Title", "Body")
         Dim WrdApp As Object = OpenInWord(DocFil & ":2-2")
         NewDrawing()
