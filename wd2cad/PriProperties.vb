@@ -12,7 +12,7 @@ Imports Autodesk.AutoCAD.EditorInput
 Public Class PriProperties
 
    Private IsInit As Boolean = True
-   Private FilLnk As LinkDataType = Nothing
+   Private PrcLnk As LinkDataType = Nothing
    ' The reference being edited, kept from load, since a failed Accept empties AppPrcLst.
    Private PrcIdt As ObjectId = ObjectId.Null
 
@@ -34,30 +34,30 @@ Public Class PriProperties
 
          Using ActTrn As Transaction = ActDbs.TransactionManager.StartTransaction
 
-            Dim ActIdt As BlockReference = DirectCast(PrcIdt.GetObject(OpenMode.ForWrite), BlockReference)
+            Dim LnkRef As BlockReference = DirectCast(PrcIdt.GetObject(OpenMode.ForWrite), BlockReference)
             ' The single factor is applied to all three axes, so the object always scales
             ' uniformly.
-            ActIdt.ScaleFactors = New Scale3d(SclFac, SclFac, SclFac)
+            LnkRef.ScaleFactors = New Scale3d(SclFac, SclFac, SclFac)
 
-            Dim ColID(0 To 6) As Short
-            Dim DatSet(0 To 6) As String
+            Dim LnkCod(0 To 6) As Short
+            Dim LnkDat(0 To 6) As String
 
-            ' Record layout is group code 1001 for the application name, then 1000 strings: format
-            ' "2.0", link file, link name, file write time, style and scale text.
-            ColID(0) = 1001 : DatSet(0) = "DSTP_WD2CAD"
-            ColID(1) = 1000 : DatSet(1) = "2.0"
-            ColID(2) = 1000 : DatSet(2) = PrcFil.Text
-            ColID(3) = 1000 : DatSet(3) = PrcAra.Text
+            ' Record layout is the application name, then strings: format "2.0", link file, link
+            ' name, file write time, style and scale text.
+            LnkCod(0) = GroupCode.ApplicationName : LnkDat(0) = "DSTP_WD2CAD"
+            LnkCod(1) = GroupCode.ExtendedDataAsciiString : LnkDat(1) = "2.0"
+            LnkCod(2) = GroupCode.ExtendedDataAsciiString : LnkDat(2) = PrcFil.Text
+            LnkCod(3) = GroupCode.ExtendedDataAsciiString : LnkDat(3) = PrcAra.Text
             ' The time comes from the resolved file, never from the relative text.
-            ColID(4) = 1000 : DatSet(4) = IO.File.GetLastWriteTime(RefNam).ToString
-            ColID(5) = 1000 : DatSet(5) = StyLst.Text
-            ColID(6) = 1000 : DatSet(6) = Me.SclFac.Text
+            LnkCod(4) = GroupCode.ExtendedDataAsciiString : LnkDat(4) = IO.File.GetLastWriteTime(RefNam).ToString
+            LnkCod(5) = GroupCode.ExtendedDataAsciiString : LnkDat(5) = StyLst.Text
+            LnkCod(6) = GroupCode.ExtendedDataAsciiString : LnkDat(6) = Me.SclFac.Text
 
-            XdataSet(ActIdt, ColID, DatSet)
+            XdataSet(LnkRef, LnkCod, LnkDat)
 
             ' On success the list holds only the edited reference.
             AppPrcLst.Clear()
-            AppPrcLst.Add(ActIdt.ObjectId)
+            AppPrcLst.Add(LnkRef.ObjectId)
 
             ActTrn.Commit()
 
@@ -92,7 +92,7 @@ Public Class PriProperties
       Me.Text = "Word2CAD " + My.Application.Info.Version.Major.ToString + "." + My.Application.Info.Version.Minor.ToString + " Existing Properties"
 
       If AppPrcLst.Count = 1 Then
-         Dim Limit(0 To 7) As Short : Dim PrvVal(0 To 7) As Object
+         Dim LnkCod(0 To 7) As Short : Dim LnkVal(0 To 7) As Object
 
          For Each StyFil As String In FindStylesAll("WSS") : StyLst.Items.Add(IO.Path.GetFileNameWithoutExtension(StyFil)) : Next
 
@@ -100,19 +100,19 @@ Public Class PriProperties
 
             Dim ActIdt As ObjectId = AppPrcLst.Item(0)
             PrcIdt = ActIdt
-            Dim MyCad As BlockReference = DirectCast(ActIdt.GetObject(OpenMode.ForRead), BlockReference)
+            Dim LnkRef As BlockReference = DirectCast(ActIdt.GetObject(OpenMode.ForRead), BlockReference)
 
-            If XdataGet(MyCad, "DSTP_WD2CAD", Limit, PrvVal) Then
-               Me.FilLnk = LinkDataEval(PrvVal)
+            If XdataGet(LnkRef, "DSTP_WD2CAD", LnkCod, LnkVal) Then
+               Me.PrcLnk = LinkDataEval(LnkVal)
 
-               Me.PrcFil.Text = Me.FilLnk.FilAct
+               Me.PrcFil.Text = Me.PrcLnk.FilAct
                ' Drops the five characters "file:", so "file:\\srv\a.docx" becomes "\\srv\a.docx".
                If PrcFil.Text.ToLower.StartsWith("file:\\") Then Me.PrcFil.Text = Me.PrcFil.Text.Substring(5)
-               Me.PrcAra.Text = Me.FilLnk.LnkNam
+               Me.PrcAra.Text = Me.PrcLnk.LnkNam
 
                ' A style missing from the list leaves the drop-down unselected.
-               If StyLst.Items.Contains(Me.FilLnk.StyNam) Then Me.StyLst.Text = Me.FilLnk.StyNam
-               Me.SclFac.Text = Me.FilLnk.SclFac
+               If StyLst.Items.Contains(Me.PrcLnk.StyNam) Then Me.StyLst.Text = Me.PrcLnk.StyNam
+               Me.SclFac.Text = Me.PrcLnk.SclFac
 
                ' Setting a radio button fires its handler, but the text already matches that mode,
                ' so nothing is converted.
@@ -166,9 +166,9 @@ Public Class PriProperties
          ' unchanged.
          If Titled(ActEdt) Then
             If IsRelativeName(Me.PrcFil.Text) Then
-               FilLnk.FilAct = GetRelativeRev(FullName(ActEdt), Me.PrcFil.Text)
-               FilLnk.FilLnk = FilLnk.FilAct
-               Me.PrcFil.Text = FilLnk.FilLnk
+               PrcLnk.FilAct = GetRelativeRev(FullName(ActEdt), Me.PrcFil.Text)
+               PrcLnk.FilLnk = PrcLnk.FilAct
+               Me.PrcFil.Text = PrcLnk.FilLnk
             End If
          End If
 
@@ -181,9 +181,9 @@ Public Class PriProperties
 
          If Titled(ActEdt) Then
             If Not IsRelativeName(Me.PrcFil.Text) Then
-               FilLnk.FilAct = Me.PrcFil.Text
-               FilLnk.FilLnk = GetRelativePath(FullName(ActEdt), Me.PrcFil.Text)
-               Me.PrcFil.Text = FilLnk.FilLnk
+               PrcLnk.FilAct = Me.PrcFil.Text
+               PrcLnk.FilLnk = GetRelativePath(FullName(ActEdt), Me.PrcFil.Text)
+               Me.PrcFil.Text = PrcLnk.FilLnk
             End If
          End If
 

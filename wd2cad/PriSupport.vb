@@ -129,9 +129,9 @@ Public Module PriSupport
                     ' Blocks without this application's XDATA are skipped without a message.
                     If XdataGet(obj, "DSTP_WD2CAD", ResDat, RbfDat) Then
 
-                        ' FrsNam starts True, so a failed connection, document open, selection
+                        ' PrcErr starts True, so a failed connection, document open, selection
                         ' check or range lookup all end in the error message.
-                        Dim FrsNam As Boolean = True
+                        Dim PrcErr As Boolean = True
                         Dim UseDat As AppSupport.LinkDataType = LinkDataEval(RbfDat)
 
                         ' ===================================================================
@@ -146,8 +146,8 @@ Public Module PriSupport
 
                         EchoString(ActEdt, "DS> Processing (" & UseDat.LnkNam & ") of (" & UseDat.FilAct & ") ...", False)
                         ' A new Word driver is created and disposed for every block.
-                        Using WdsObments As New WordComDriver(True)
-                            If WdsObments.Connected Then
+                        Using WrdDrv As New WordComDriver(True)
+                            If WrdDrv.Connected Then
 
                                 SetStatus(ActEdt, "Waiting for Word Connection ... Connected.")
                                 ' DoEvents lets the status text show while Word work blocks the
@@ -156,18 +156,18 @@ Public Module PriSupport
 
                                 ' Open Document for Processing
 
-                                If WdsObments.ShowOpen(UseDat.FilAct) Then
+                                If WrdDrv.ShowOpen(UseDat.FilAct) Then
                                     ' Found Selection Named "Link"
 
-                                    If WdsObments.CheckSelection() Then
+                                    If WrdDrv.CheckSelection() Then
                                         ' Get "Link" Range
 
-                                        If WdsObments.ShowRange(UseDat.LnkNam) Then
+                                        If WrdDrv.ShowRange(UseDat.LnkNam) Then
                                             ' Process Link into Block
                                             Using WdsTrs As Autodesk.AutoCAD.DatabaseServices.Transaction = ActDbs.TransactionManager.StartTransaction()
-                                                ' SelectionToBlock returns True on success; FrsNam
+                                                ' SelectionToBlock returns True on success; PrcErr
                                                 ' holds the inverse.
-                                                FrsNam = Not WdsObments.SelectionToBlock(btr.ObjectId)
+                                                PrcErr = Not WrdDrv.SelectionToBlock(btr.ObjectId)
                                                 WdsTrs.Commit()
                                             End Using
                                         End If
@@ -184,17 +184,17 @@ Public Module PriSupport
                             ' ===================================================================
                             ' Update XDATA Values
                             ' ===================================================================
-                            ResDat(4) = 1000
+                            ResDat(4) = GroupCode.ExtendedDataAsciiString
                             ' The XDATA is rewritten whether or not the rebuild succeeded. Index 4
-                            ' gets the source date under code 1000, the XDATA string code, and the
-                            ' next change check compares against it.
-                            UseDat.OrgDat = WdsObments.GetDateTime(UseDat.FilAct)
+                            ' gets the source date as an XDATA string, and the next change check
+                            ' compares against it.
+                            UseDat.OrgDat = WrdDrv.GetDateTime(UseDat.FilAct)
                             LinkDataSet(RbfDat, UseDat)
                             XdataSet(obj, ResDat, RbfDat)
 
                         End Using
 
-                        If Not FrsNam Then
+                        If Not PrcErr Then
                             EchoString(ActEdt, "DS> Processing (" & UseDat.LnkNam & ") of (" & RbfDat(2) & ") ... Done.", True)
                         Else
                             EchoString(ActEdt, "DS> Processing (" & UseDat.LnkNam & ") of (" & RbfDat(2) & ") ... Error!", True)

@@ -5,18 +5,17 @@ Imports System.IO
 Public Class SecWmfExport
     Private Sub Accept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Accept.Click
         Dim FltVal As New List(Of TypedValue)
-        ' Group code 0 filters on entity type, and the comma-separated list accepts either TEXT or
-        ' MTEXT.
-        FltVal.Add(New TypedValue(0, "TEXT,MTEXT"))
+        ' The entity type filter's comma-separated list accepts either TEXT or MTEXT.
+        FltVal.Add(New TypedValue(DxfCode.Start, "TEXT,MTEXT"))
         EchoString(ActEdt, "DS> Select a Rectangular Array of Text/Mtext ...", True)
-        Dim FltFlt = New SelectionFilter(FltVal.ToArray)
-        Dim SelAll = ActEdt.GetSelection(FltFlt)
+        Dim SelFlt = New SelectionFilter(FltVal.ToArray)
+        Dim SelRes = ActEdt.GetSelection(SelFlt)
         ' A cancelled or empty selection closes the dialog without writing a metafile.
-        If SelAll.Status <> PromptStatus.OK Then Me.Close() : Exit Sub
+        If SelRes.Status <> PromptStatus.OK Then Me.Close() : Exit Sub
         ' The same file name is reused on every run and removed after insertion.
         Dim MetFln = Path.GetTempPath() + "\tempfile.wmf"
         Using HndTrs = ActDbs.TransactionManager.StartTransaction
-            If ExportWMF(New List(Of ObjectId)(SelAll.Value.GetObjectIds), MetFln, True) Then
+            If ExportWMF(New List(Of ObjectId)(SelRes.Value.GetObjectIds), MetFln, True) Then
                 Using DrvWrd As New WordComDriver(False)
                     If DrvWrd.Connected Then
                         DrvWrd.AddMetafile(MetFln, VerScl.Text, HorScl.Text, RotAng.Value)
