@@ -18,18 +18,18 @@ Public Class PriDwgUpdate
     Private Sub AddFil_Click(sender As Object, e As EventArgs) Handles AddFil.Click
 
         Using FilBro As New OpenFileDialog
-            Dim SeLst As String
+            Dim SelFil As String
 
             FilBro.Filter = "CAD Drawing Files (*.dwg)|*.dwg"
             FilBro.Title = "Select Drawing Files"
             FilBro.Multiselect = True
 
             If FilBro.ShowDialog() = DialogResult.OK Then
-                For Each SeLst In FilBro.FileNames
+                For Each SelFil In FilBro.FileNames
                     ' Names already listed are skipped, so repeated adds do not queue the same
                     ' drawing twice.
-                    If SrcLst.Items.Contains(SeLst) = False Then
-                        SrcLst.Items.Add(SeLst)
+                    If SrcLst.Items.Contains(SelFil) = False Then
+                        SrcLst.Items.Add(SelFil)
                     End If
                 Next
             End If
@@ -42,7 +42,7 @@ Public Class PriDwgUpdate
         Dim FilLst() As String
         Dim FolBrw As New FolderBrowserDialog
         Dim SrcDir As String
-        Dim SubStr As String
+        Dim DwgFil As String
 
         FolBrw.Description = "Select Folder to Scan"
         FolBrw.ShowNewFolderButton = False
@@ -54,9 +54,9 @@ Public Class PriDwgUpdate
             Else
                 FilLst = Directory.GetFiles(SrcDir, "*.dwg", SearchOption.AllDirectories)
             End If
-            For Each SubStr In FilLst
-                If SrcLst.Items.Contains(SubStr) = False Then
-                    SrcLst.Items.Add(SubStr)
+            For Each DwgFil In FilLst
+                If SrcLst.Items.Contains(DwgFil) = False Then
+                    SrcLst.Items.Add(DwgFil)
                 End If
             Next
         End If
@@ -186,12 +186,12 @@ Public Class PriDwgUpdate
                                                         If CType(NewTrn.GetObject(BlkRef.BlockTableRecord, OpenMode.ForRead), BlockTableRecord).Name.StartsWith("WD2CAD_") Then
                                                             Using CurRes As ResultBuffer = BlkTblRecObj.XData
                                                                 If CurRes IsNot Nothing Then
-                                                                    Dim DerRes As New List(Of String)
+                                                                    Dim XdaLst As New List(Of String)
                                                                     For Each CurTyp As Object In CurRes
                                                                         Dim TypVal As TypedValue = CType(CurTyp, TypedValue)
-                                                                        DerRes.Add(TypVal.Value.ToString)
+                                                                        XdaLst.Add(TypVal.Value.ToString)
                                                                     Next
-                                                                    Dim DerDwg As String = ""
+                                                                    Dim SrcDoc As String = ""
                                                                     Dim CurDat As Date
                                                                     ' The XData holds the application name in item 0 and
                                                                     ' a format version in item 1. Version "1.0" keeps
@@ -199,25 +199,25 @@ Public Class PriDwgUpdate
                                                                     ' item 4. Any other name or version leaves no source
                                                                     ' path, so the existence check below skips the
                                                                     ' block.
-                                                                    Select Case DerRes.Item(0)
+                                                                    Select Case XdaLst.Item(0)
                                                                         Case "DSTP_WD2CAD"
-                                                                            Select Case DerRes.Item(1)
+                                                                            Select Case XdaLst.Item(1)
                                                                                 Case "1.0"
-                                                                                    DerDwg = DerRes.Item(2)
-                                                                                    CurDat = CType(DerRes.Item(3), Date)
+                                                                                    SrcDoc = XdaLst.Item(2)
+                                                                                    CurDat = CType(XdaLst.Item(3), Date)
                                                                                 Case "2.0"
-                                                                                    DerDwg = DerRes.Item(2)
-                                                                                    CurDat = CType(DerRes.Item(4), Date)
+                                                                                    SrcDoc = XdaLst.Item(2)
+                                                                                    CurDat = CType(XdaLst.Item(4), Date)
                                                                             End Select
                                                                     End Select
-                                                                    If File.Exists(DerDwg) Then
-                                                                        Dim DerDat As Date = FileDateTime(DerDwg)
+                                                                    If File.Exists(SrcDoc) Then
+                                                                        Dim SrcDat As Date = FileDateTime(SrcDoc)
                                                                         ' DateDiff with "n" counts minute boundaries
                                                                         ' crossed, not elapsed time. A stored 10:15:50
                                                                         ' against a source time of 10:16:05 gives 1 and
                                                                         ' flags the drawing. A stored 10:15:10 against
                                                                         ' 10:15:55 gives 0 and does not.
-                                                                        If DateDiff("n", CurDat, DerDat) > 0 Then
+                                                                        If DateDiff("n", CurDat, SrcDat) > 0 Then
                                                                             NewDwgVer = True
                                                                             Exit For
                                                                         End If

@@ -20,7 +20,6 @@ Module PriLaunch
             If Bkr.Name.ToUpper.StartsWith("WD2CAD") Then
                 Dim lstTyp() As Short = Nothing
                 Dim lstMix() As Object = Nothing
-                Dim dicAtt As New Dictionary(Of String, String)
                 ' Only blocks carrying DSTP_WD2CAD xdata open a document; other blocks are
                 ' ignored.
                 If SupExtEntity.XdataGet(Bkr, "DSTP_WD2CAD", lstTyp, lstMix) Then

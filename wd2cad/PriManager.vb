@@ -24,48 +24,48 @@ Public Class PriManager
             ' with its row.
             Dim ObjId As ObjectId = CType(LnkGrd.Rows(e.RowIndex).Tag, ObjectId)
             ' Eight slots are prepared for the xdata read below.
-            Dim dSize As Short() = New System.Int16() {0, 0, 0, 0, 0, 0, 0, 0}
-            Dim dData As Object() = {Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing}
+            Dim LnkCod As Short() = New System.Int16() {0, 0, 0, 0, 0, 0, 0, 0}
+            Dim LnkVal As Object() = {Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing}
 
             ' GetObject needs an open transaction, which is committed at the end even when only
             ' reading.
-            Using Tranzact As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
+            Using Trn As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
                 Dim DatBlk As BlockReference = CType(ObjId.GetObject(OpenMode.ForRead), BlockReference)
                 ' Without xdata under this application name the details grid stays empty and all
                 ' four action buttons stay disabled.
-                If SupExtEntity.XdataGet(DatBlk, "DSTP_WD2CAD", dSize, dData) Then
-                    Dim dLynk As AppSupport.LinkDataType = PriSupport.LinkDataEval(dData)
+                If SupExtEntity.XdataGet(DatBlk, "DSTP_WD2CAD", LnkCod, LnkVal) Then
+                    Dim LnkDat As AppSupport.LinkDataType = PriSupport.LinkDataEval(LnkVal)
 
-                    DatGrd.Rows.Add("Link Name:", dLynk.LnkNam)
-                    DatGrd.Rows.Add("Stored File:", dLynk.FilLnk)
-                    DatGrd.Rows.Add("Absolute Path:", Path.GetDirectoryName(dLynk.FilAct))
-                    DatGrd.Rows.Add("File Name:", Path.GetFileName(dLynk.FilAct))
-                    DatGrd.Rows.Add("Style:", dLynk.StyNam)
-                    DatGrd.Rows.Add("Scale:", dLynk.SclFac)
+                    DatGrd.Rows.Add("Link Name:", LnkDat.LnkNam)
+                    DatGrd.Rows.Add("Stored File:", LnkDat.FilLnk)
+                    DatGrd.Rows.Add("Absolute Path:", Path.GetDirectoryName(LnkDat.FilAct))
+                    DatGrd.Rows.Add("File Name:", Path.GetFileName(LnkDat.FilAct))
+                    DatGrd.Rows.Add("Style:", LnkDat.StyNam)
+                    DatGrd.Rows.Add("Scale:", LnkDat.SclFac)
 
                     ' Link names of the form WD2CAD_<stamp> carry their creation time in the
                     ' second underscore field: characters 0-3 are the year, then two each for
                     ' month, day, hour, minute and second. Any other name shows no Created row.
-                    If dLynk.LnkNam.StartsWith("WD2CAD_") Then
-                        Dim Fcount() As String = dLynk.LnkNam.Split("_")
-                        Dim dYr As Integer = CInt(Fcount(1).Substring(0, 4))
-                        Dim dMo As Integer = CInt(Fcount(1).Substring(4, 2))
-                        Dim dDa As Integer = CInt(Fcount(1).Substring(6, 2))
-                        Dim dHr As Integer = CInt(Fcount(1).Substring(8, 2))
-                        Dim dMi As Integer = CInt(Fcount(1).Substring(10, 2))
-                        Dim dSe As Integer = CInt(Fcount(1).Substring(12, 2))
-                        Dim caNow As DateTime = New DateTime(dYr, dMo, dDa, dHr, dMi, dSe)
-                        DatGrd.Rows.Add("Created:", caNow.ToString)
+                    If LnkDat.LnkNam.StartsWith("WD2CAD_") Then
+                        Dim NamPrt() As String = LnkDat.LnkNam.Split("_")
+                        Dim dYr As Integer = CInt(NamPrt(1).Substring(0, 4))
+                        Dim dMo As Integer = CInt(NamPrt(1).Substring(4, 2))
+                        Dim dDa As Integer = CInt(NamPrt(1).Substring(6, 2))
+                        Dim dHr As Integer = CInt(NamPrt(1).Substring(8, 2))
+                        Dim dMi As Integer = CInt(NamPrt(1).Substring(10, 2))
+                        Dim dSe As Integer = CInt(NamPrt(1).Substring(12, 2))
+                        Dim CrtDat As DateTime = New DateTime(dYr, dMo, dDa, dHr, dMi, dSe)
+                        DatGrd.Rows.Add("Created:", CrtDat.ToString)
                     End If
 
-                    DatGrd.Rows.Add("Updated:", dLynk.OrgDat)
+                    DatGrd.Rows.Add("Updated:", LnkDat.OrgDat)
 
-                    If File.Exists(dLynk.FilAct) Then
-                        Dim dDate As DateTime = File.GetLastWriteTime(dLynk.FilAct)
+                    If File.Exists(LnkDat.FilAct) Then
+                        Dim dDate As DateTime = File.GetLastWriteTime(LnkDat.FilAct)
                         DatGrd.Rows.Add("File Date:", dDate)
                         ' Compares the stored update time with the file's last write time. CDate
                         ' needs OrgDat to hold a parseable date.
-                        DatGrd.Rows.Add("Difference:", GenDateTime.DateDiffWords(CDate(dLynk.OrgDat), dDate, False))
+                        DatGrd.Rows.Add("Difference:", GenDateTime.DateDiffWords(CDate(LnkDat.OrgDat), dDate, False))
                     Else
                         DatGrd.Rows.Add("Current:", "File Not Found!")
                     End If
@@ -88,7 +88,7 @@ Public Class PriManager
                     OptZom.Enabled = True
                 End If
 
-                Tranzact.Commit()
+                Trn.Commit()
             End Using
         End If
     End Sub
@@ -135,11 +135,11 @@ Public Class PriManager
         If MsgBox("Are you sure you want to delete this?", MsgBoxStyle.YesNo, Text) = MsgBoxResult.Yes Then
             Dim ObjId As ObjectId = CType(LnkGrd.Rows(LnkGrd.CurrentCell.RowIndex).Tag, ObjectId)
 
-            Using Tranzact As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
+            Using Trn As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
                 ' Erase needs the block opened for write and takes effect only on Commit.
                 Dim DatBlk As BlockReference = CType(ObjId.GetObject(OpenMode.ForWrite), BlockReference)
                 DatBlk.Erase()
-                Tranzact.Commit()
+                Trn.Commit()
             End Using
 
             ' Redraws the view so the erased block disappears at once.
@@ -153,38 +153,37 @@ Public Class PriManager
     Private Sub OptLaunch_Click(sender As Object, e As EventArgs) Handles OptRun.Click
         Dim ObjId As ObjectId = CType(LnkGrd.Rows(LnkGrd.CurrentCell.RowIndex).Tag, ObjectId)
 
-        Using Tranzact As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
+        Using Trn As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
             Dim DatBlk As BlockReference = CType(ObjId.GetObject(OpenMode.ForRead), BlockReference)
 
             ' Only blocks whose name starts with WD2CAD, in any case, open a document.
             If DatBlk.Name.ToUpper.StartsWith("WD2CAD") Then
-                Dim Xpack As Short() = Nothing
-                Dim Xtype As Object() = Nothing
-                Dim Xdata As New Dictionary(Of String, String)
+                Dim LnkCod As Short() = Nothing
+                Dim LnkVal As Object() = Nothing
 
-                If SupExtEntity.XdataGet(DatBlk, "DSTP_WD2CAD", Xpack, Xtype) Then
-                    Dim dLynk As AppSupport.LinkDataType = PriSupport.LinkDataEval(Xtype)
+                If SupExtEntity.XdataGet(DatBlk, "DSTP_WD2CAD", LnkCod, LnkVal) Then
+                    Dim LnkDat As AppSupport.LinkDataType = PriSupport.LinkDataEval(LnkVal)
 
-                    Using Manager As New WordComDriver(True)
-                        Manager.ShowOpen(dLynk.FilAct)
-                        Manager.WordOpened = False
+                    Using WrdDrv As New WordComDriver(True)
+                        WrdDrv.ShowOpen(LnkDat.FilAct)
+                        WrdDrv.WordOpened = False
                     End Using
                 End If
             End If
 
-            Tranzact.Commit()
+            Trn.Commit()
         End Using
     End Sub
 
     Private Sub OptZoom_Click(sender As Object, e As EventArgs) Handles OptZom.Click
         Dim ObjId As ObjectId = CType(LnkGrd.Rows(LnkGrd.CurrentCell.RowIndex).Tag, ObjectId)
 
-        Using Tranzact As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
+        Using Trn As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
             Dim DatBlk As BlockReference = CType(ObjId.GetObject(OpenMode.ForRead), BlockReference)
 
             SupExtEditor.ZoomWindow(SupExtEditor.ActEdt, DatBlk.GeometricExtents.MinPoint, DatBlk.GeometricExtents.MaxPoint, 0.05F)
 
-            Tranzact.Commit()
+            Trn.Commit()
         End Using
     End Sub
 
@@ -206,11 +205,11 @@ Public Class PriManager
 
         ' Selects INSERT entities that carry xdata under DSTP_WD2CAD, across the whole
         ' drawing.
-        Dim HanTypes(1) As TypedValue
-        HanTypes.SetValue(New TypedValue(DxfCode.Start, "INSERT"), 0)
-        HanTypes.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, "DSTP_WD2CAD"), 1)
+        Dim FltVal(1) As TypedValue
+        FltVal.SetValue(New TypedValue(DxfCode.Start, "INSERT"), 0)
+        FltVal.SetValue(New TypedValue(DxfCode.ExtendedDataRegAppName, "DSTP_WD2CAD"), 1)
 
-        Dim SelFilter As SelectionFilter = New SelectionFilter(HanTypes)
+        Dim SelFilter As SelectionFilter = New SelectionFilter(FltVal)
         Dim SelRslt As PromptSelectionResult = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Editor.SelectAll(SelFilter)
 
         ' When nothing matches, the status is not OK and the grid stays empty, showing a count of
@@ -218,14 +217,14 @@ Public Class PriManager
         If SelRslt.Status = PromptStatus.OK Then
             Dim LnkLst As List(Of ObjectId) = New List(Of ObjectId)(SelRslt.Value.GetObjectIds)
 
-            Using Tranzact As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
+            Using Trn As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
                 For Each ObjId As ObjectId In LnkLst
                     Dim DatBlk As BlockReference = CType(ObjId.GetObject(OpenMode.ForRead), BlockReference)
                     Dim lRow As Integer = LnkGrd.Rows.Add(DatBlk.Name)
 
                     LnkGrd.Rows(lRow).Tag = ObjId
                 Next
-                Tranzact.Commit()
+                Trn.Commit()
             End Using
         End If
 
