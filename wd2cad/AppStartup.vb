@@ -147,7 +147,6 @@ Public Class AppStartup
             ' ===================================================
             ' Setup Menu
             ' ===================================================
-            Dim fname As String = My.Application.Info.ProductName
             Dim cmnu As Object
             Dim found As Boolean = False
             ' Major version 17 takes the .cui menu file; every other version takes .cuix.
@@ -162,9 +161,9 @@ Public Class AppStartup
                 End If
             Next
 
-            defaultListener.WriteLine("DS: menu " & MnudDir & fname & mext)
+            defaultListener.WriteLine("DS: menu " & MnudDir & ProdName & mext)
             If Not found Then
-                Autodesk.AutoCAD.ApplicationServices.Application.LoadPartialMenu(MnudDir & fname & mext)
+                Autodesk.AutoCAD.ApplicationServices.Application.LoadPartialMenu(MnudDir & ProdName & mext)
             End If
 
             ' ===================================================

@@ -180,11 +180,10 @@ Public Module AppSupport
 #Region " Version Checking "
 
     Public Function VersionNum() As Single
-        Dim cVerNum As Single = 0.0
-        Dim cVerMaj As Single = CDbl(Acad.Version.Major)
-        Dim cVerMin As Single = CDbl(Acad.Version.Minor) * 0.1
+        Dim cVerMaj As Single = Acad.Version.Major
+        Dim cVerMin As Single = Acad.Version.Minor * 0.1
         ' For example, major 25 and minor 1 give 25 + 0.1 = 25.1.
-        cVerNum = cVerMaj + cVerMin
+        Dim cVerNum As Single = cVerMaj + cVerMin
         Return CSng(cVerNum.ToString("0.0"))
     End Function
 

@@ -326,10 +326,10 @@ Public Class PriCreateNew
 
             Dim Vis As Boolean = False
             For Each Scr In Screen.AllScreens
-                Dim Ptr As New Drawing.Rectangle(Me.Left, Me.Top, Me.Width, Me.Height)
+                Dim FrmRct As New Drawing.Rectangle(Me.Left, Me.Top, Me.Width, Me.Height)
                 ' The whole window must fit inside one screen's working area. A window that spans
                 ' two screens, or that sits on a screen no longer present, is recentered.
-                If Scr.WorkingArea.Contains(Ptr) Then
+                If Scr.WorkingArea.Contains(FrmRct) Then
                     Vis = True
                     Exit For
                 End If

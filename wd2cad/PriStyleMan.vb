@@ -16,7 +16,7 @@ Public Class PriStyleMan
         End If
         SupExtEditor.FormShow(SupExtEditor.ActEdt, Me, False)
     End Sub
-    Private Sub InsSel_Click(sender As Object, e As EventArgs) Handles LaySel.Click
+    Private Sub LaySel_Click(sender As Object, e As EventArgs) Handles LaySel.Click
         Using TA As Transaction = SupExtDatabase.ActDbs.TransactionManager.StartTransaction
             Dim LayList As New List(Of String)
             LayList.AddRange(SupExtDatabase.LayerList(SupExtDatabase.ActDbs, False).ToArray)
@@ -242,7 +242,7 @@ Public Class PriStyleMan
     Private Sub SetControls(SetDic As Dictionary(Of String, String))
         OvrSiz.Text = SetDic("OvrSiz") : PagWid.Text = SetDic("PagWid") : LinSpc.Text = SetDic("LinSpc") : TabScl.Text = SetDic("TabScl")
         ImgInd.Text = SetDic("ImgInd") : ImgScl.Text = SetDic("ImgScl") : ColScl.Text = SetDic("ColScl")
-        ColScl.Text = SetDic("ColScl") : WrdFnt.Text = SetDic("WrdFnt") : InsLay.Text = SetDic("InsLay")
+        WrdFnt.Text = SetDic("WrdFnt") : InsLay.Text = SetDic("InsLay")
         ' StrCod is set after OvrFnt, so the stored flag wins over the one
         ' OvrFnt_SelectedIndexChanged may have set.
         OvrFnt.Text = SetDic("OvrFnt") : StrCod.Checked = GenStrings.ToBoolean(SetDic("StrCod"))

@@ -322,7 +322,7 @@ Public Class WordComDriver : Implements IDisposable
                                     Try
                                         Dim CelWdt As Single = CurTbl.Cell(R + 1, C + 1).Width
                                         ColWdt(C) = Math.Max(ColWdt(C), CelWdt)
-                                    Catch exx As Exception
+                                    Catch ex As Exception
                                     End Try
                                 Next
                             End If
@@ -338,7 +338,7 @@ Public Class WordComDriver : Implements IDisposable
                                 ' such as a table with fewer rows, is ignored.
                                 NewTbl.Cells(0, -1).Style = "_DATA"
                                 NewTbl.Cells(1, -1).Style = "_DATA"
-                            Catch exxx As Exception
+                            Catch ex As Exception
                             End Try
                             For R As Int32 = 0 To RowCnt - 1 Step 1
                                 ' A row whose RTF line holds a single "\cell" is merged across all
@@ -460,7 +460,7 @@ Public Class WordComDriver : Implements IDisposable
                                                     End Select
                                             End Select
                                         End If
-                                    Catch exx As Exception
+                                    Catch ex As Exception
                                     End Try
                                 Next
                             Next
@@ -472,9 +472,8 @@ Public Class WordComDriver : Implements IDisposable
                             ' Example: PagWid 100, WrpGap 10 and TxtPos -480 move it by (110,
                             ' 480). TxtPos is never positive, so Math.Abs gives the depth.
                             If WrpCol AndAlso Math.Abs(TxtPos) + NewTbl.Height > WrpHgt Then
-                                Dim RelPos As New Point3d(PagWid + WrpGap, -TxtPos, 0)
-                                Dim DspVct As Matrix3d = Matrix3d.Displacement(New Vector3d(RelPos.X, RelPos.Y, RelPos.Z))
-                                NewTbl.TransformBy(NewTbl.Ecs.PostMultiplyBy(DspVct))
+                                Dim DspMat As Matrix3d = Matrix3d.Displacement(New Vector3d(PagWid + WrpGap, -TxtPos, 0))
+                                NewTbl.TransformBy(NewTbl.Ecs.PostMultiplyBy(DspMat))
                                 TxtPosX += PagWid + WrpGap
                                 TxtPos = 0
                             End If
@@ -514,9 +513,8 @@ Public Class WordComDriver : Implements IDisposable
                         Dim NewImg As RasterImage = BlkRcd.AddImage(NewDef, ImgPnt, ImgScl)
                         NewImg.PositionUpperLeft()
                         If WrpCol AndAlso Math.Abs(TxtPos) + NewImg.Height > WrpHgt Then
-                            Dim RelPos As New Point3d(PagWid + WrpGap, -TxtPos, 0)
-                            Dim DspVct As Matrix3d = Matrix3d.Displacement(New Vector3d(RelPos.X, RelPos.Y, RelPos.Z))
-                            NewImg.TransformBy(NewImg.Ecs.PostMultiplyBy(DspVct))
+                            Dim DspMat As Matrix3d = Matrix3d.Displacement(New Vector3d(PagWid + WrpGap, -TxtPos, 0))
+                            NewImg.TransformBy(NewImg.Ecs.PostMultiplyBy(DspMat))
                             TxtPosX += PagWid + WrpGap
                             TxtPos = 0
                         End If
@@ -558,10 +556,9 @@ Public Class WordComDriver : Implements IDisposable
                                 ' inline code, including fonts and colors.
                                 NewTxt.Contents = NewTxt.Text
                             ElseIf StyOid.IsValid Then
-                                Dim StyRpl As String = String.Empty
                                 ' With a text style, the first inline font code is removed so the
                                 ' style's font applies.
-                                StyRpl = String.Concat("\f", NewTxt.Contents.Extract("\f", ";"), ";")
+                                Dim StyRpl As String = String.Concat("\f", NewTxt.Contents.Extract("\f", ";"), ";")
                                 NewTxt.Contents = NewTxt.Contents.Replace(StyRpl, "")
                                 NewTxt.TextStyleId = StyOid
                                 If StyRcd.TextSize > 0 AndAlso TxtHgt = 0 Then NewTxt.TextHeight = StyRcd.TextSize
@@ -615,8 +612,7 @@ Public Class WordComDriver : Implements IDisposable
                                             If I = 0 Then
                                                 ParPrt(I) = Format(CDbl(ParPrt(I)) * TabScl, "0.0")
                                             ElseIf (ParPrt(I).StartsWith("l") Or ParPrt(I).StartsWith("t")) AndAlso Not ParPrt(I).StartsWith("tr") Then
-                                                Dim LftPrt As String = ""
-                                                LftPrt = Right(ParPrt(I), Len(ParPrt(I)) - 1)
+                                                Dim LftPrt As String = Right(ParPrt(I), Len(ParPrt(I)) - 1)
                                                 If IsNumeric(LftPrt) Then
                                                     LftPrt = Format(CDbl(LftPrt) * TabScl, "0.0")
                                                     ParPrt(I) = Mid(ParPrt(I), 1, 1) + LftPrt
@@ -655,9 +651,8 @@ Public Class WordComDriver : Implements IDisposable
                             BlkRcd.AppendEntity(NewTxt)
                             ActTrn.AddNewlyCreatedDBObject(NewTxt, True)
                             If WrpCol AndAlso Math.Abs(TxtPos) + NewTxt.ActualHeight > WrpHgt Then
-                                Dim RelPos As New Point3d(PagWid + WrpGap, -TxtPos, 0)
-                                Dim DspVct As Matrix3d = Matrix3d.Displacement(New Vector3d(RelPos.X, RelPos.Y, RelPos.Z))
-                                NewTxt.TransformBy(NewTxt.Ecs.PostMultiplyBy(DspVct))
+                                Dim DspMat As Matrix3d = Matrix3d.Displacement(New Vector3d(PagWid + WrpGap, -TxtPos, 0))
+                                NewTxt.TransformBy(NewTxt.Ecs.PostMultiplyBy(DspMat))
                                 TxtPosX += PagWid + WrpGap
                                 TxtPos = 0
                             End If
@@ -740,14 +735,14 @@ Public Class WordComDriver : Implements IDisposable
                     WrdAct.Visible = True
                 End Try
                 If WrdAct Is Nothing Then Return False
-                Dim wrdDoc As Object = False
+                Dim DocFnd As Boolean = False
                 For Each aDoc As Object In WrdAct.Documents
                     If StrComp(aDoc.FullName, FilNam, CompareMethod.Text) = 0 Then
-                        wrdDoc = True
+                        DocFnd = True
                         aDoc.Activate()
                     End If
                 Next
-                If Not wrdDoc Then
+                If Not DocFnd Then
                     Try
                         Dim MngDoc As Object = WrdAct.Documents.Open(FilNam)
                         MngDoc.Activate()
