@@ -24,8 +24,8 @@ Public Class PriManager
             ' with its row.
             Dim ObjId As ObjectId = CType(LnkGrd.Rows(e.RowIndex).Tag, ObjectId)
             ' Eight slots are prepared for the xdata read below.
-            Dim LnkCod As Short() = New System.Int16() {0, 0, 0, 0, 0, 0, 0, 0}
-            Dim LnkVal As Object() = {Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing}
+            Dim XdaCod As Short() = New System.Int16() {0, 0, 0, 0, 0, 0, 0, 0}
+            Dim XdaVal As Object() = {Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing}
 
             ' GetObject needs an open transaction, which is committed at the end even when only
             ' reading.
@@ -33,8 +33,8 @@ Public Class PriManager
                 Dim DatBlk As BlockReference = CType(ObjId.GetObject(OpenMode.ForRead), BlockReference)
                 ' Without xdata under this application name the details grid stays empty and all
                 ' four action buttons stay disabled.
-                If SupExtEntity.XdataGet(DatBlk, "DSTP_WD2CAD", LnkCod, LnkVal) Then
-                    Dim LnkDat As AppSupport.LinkDataType = PriSupport.LinkDataEval(LnkVal)
+                If SupExtEntity.XdataGet(DatBlk, "DSTP_WD2CAD", XdaCod, XdaVal) Then
+                    Dim LnkDat As AppSupport.LinkDataType = PriSupport.LinkDataEval(XdaVal)
 
                     DatGrd.Rows.Add("Link Name:", LnkDat.LnkNam)
                     DatGrd.Rows.Add("Stored File:", LnkDat.FilLnk)
@@ -158,11 +158,11 @@ Public Class PriManager
 
             ' Only blocks whose name starts with WD2CAD, in any case, open a document.
             If DatBlk.Name.ToUpper.StartsWith("WD2CAD") Then
-                Dim LnkCod As Short() = Nothing
-                Dim LnkVal As Object() = Nothing
+                Dim XdaCod As Short() = Nothing
+                Dim XdaVal As Object() = Nothing
 
-                If SupExtEntity.XdataGet(DatBlk, "DSTP_WD2CAD", LnkCod, LnkVal) Then
-                    Dim LnkDat As AppSupport.LinkDataType = PriSupport.LinkDataEval(LnkVal)
+                If SupExtEntity.XdataGet(DatBlk, "DSTP_WD2CAD", XdaCod, XdaVal) Then
+                    Dim LnkDat As AppSupport.LinkDataType = PriSupport.LinkDataEval(XdaVal)
 
                     Using WrdDrv As New WordComDriver(True)
                         WrdDrv.ShowOpen(LnkDat.FilAct)

@@ -151,8 +151,7 @@ Public Class WordComDriver : Implements IDisposable
         Dim TblOid As ObjectId = ObjectId.Null
         Dim TblDic As DBDictionary = Nothing
         Try
-            Dim TblDoi As ObjectId = ActDbs.TableStyleDictionaryId
-            TblDic = TblDoi.GetObject(OpenMode.ForWrite)
+            TblDic = ActDbs.TableStyleDictionaryId.GetObject(OpenMode.ForWrite)
         Catch ex As Exception
             Return False
         End Try
@@ -199,11 +198,10 @@ Public Class WordComDriver : Implements IDisposable
         If _WrdApp.Version >= 12 Then
             _WrdApp.Selection.Range.ExportFragment(TxtFil, 6)
         Else
-            Dim NewDoc As Object = Nothing
             ' This path saves the fragment through a hidden new document and overwrites the
             ' clipboard.
             _WrdApp.Selection.Range.Copy()
-            NewDoc = _WrdApp.Documents.Add(, , , False)
+            Dim NewDoc As Object = _WrdApp.Documents.Add(, , , False)
             NewDoc.Content.Paste()
             NewDoc.SaveAs(TxtFil, 6)
             NewDoc.Characters(1).Copy()
