@@ -144,11 +144,15 @@ Public Class AppTests
     <Fact>
     Public Sub HelpButtonOfEachDialog()
         DrawingWithLink("j12")
-        Dim ClkHlp = Sub(F As Form, BtnNam As String) F.BeginInvoke(Sub()
-                                                                        Click(F, BtnNam)
-                                                                        AppPrcLst.Clear() ' WDPROPS then rebuilds nothing
-                                                                        F.Close()
-                                                                    End Sub)
+        Dim DiaLst As New List(Of Form)
+        Dim ClkHlp = Sub(F As Form, BtnNam As String)
+                         DiaLst.Add(F)
+                         F.BeginInvoke(Sub()
+                                           Click(F, BtnNam)
+                                           AppPrcLst.Clear() ' WDPROPS then rebuilds nothing
+                                           F.Close()
+                                       End Sub)
+                     End Sub
         OnDialog(Of AppDefaults)(Sub(F) ClkHlp(F, "ShoHlp")) : Command("WDDEFAULTS")
         OnDialog(Of PriCreateNew)(Sub(F) ClkHlp(F, "ShoHlp")) : Command("WDNEW")
         OnDialog(Of SecWmfExport)(Sub(F) ClkHlp(F, "HelpShow")) : Command("WDEXPORT")
@@ -163,6 +167,8 @@ Public Class AppTests
         Dim HlpFil = {"Defaults", "PlaceNew", "DwgExport", "DwgUpdate", "Manager", "StyleMan", "ExistProp"}.Select(Function(T) Path.Combine(DllDir, "Help", T & ".htm"))
         Assert.Equal(HlpFil, MsgLst.Where(Function(M) M.Contains("help viewer")).Select(Function(M) M.Split(""""c)(1)))
         Assert.All(HlpFil, Sub(F) Assert.True(File.Exists(F), F))
+        ' Each command disposes its dialog once it has closed, so none is left for the finalizer.
+        Assert.All(DiaLst, Sub(F) Assert.True(F.IsDisposed, F.Name))
     End Sub
 
     ''' <summary>A new drawing with one linked block made by WDNEW; its document.</summary>

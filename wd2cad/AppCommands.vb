@@ -4,14 +4,17 @@ Imports Autodesk.AutoCAD.EditorInput
 Imports AcadApp = Autodesk.AutoCAD.ApplicationServices.Application
 
 ''' <summary>
-''' The commands, one per job. Each only creates the real class and sets it going; the command
-''' names are the application prefix AppIni followed by the job.
+''' The commands, one per job. Each only creates the real class and sets it going, and disposes
+''' its dialog once it has closed; the command names are the application prefix AppIni followed
+''' by the job.
 ''' </summary>
 Public Class AppCommands
 
     <CommandMethod(AppIni & "NEW")>
     Public Sub CmdNew()
-        AcadApp.ShowModalDialog(New PriCreateNew)
+        Using DiaFrm As New PriCreateNew
+            AcadApp.ShowModalDialog(DiaFrm)
+        End Using
     End Sub
 
     <CommandMethod(AppIni & "UPDATE")>
@@ -38,38 +41,52 @@ Public Class AppCommands
 
         AppPrcLst.Clear()
         AppPrcLst.Add(per.ObjectId)
-        AcadApp.ShowModalDialog(New PriProperties)
+        Using DiaFrm As New PriProperties
+            AcadApp.ShowModalDialog(DiaFrm)
+        End Using
         If AppPrcLst.Contains(per.ObjectId) Then UpdateCollection()
     End Sub
 
     <CommandMethod(AppIni & "MANAGER")>
     Public Sub CmdManager()
-        AcadApp.ShowModalDialog(New PriManager)
+        Using DiaFrm As New PriManager
+            AcadApp.ShowModalDialog(DiaFrm)
+        End Using
     End Sub
 
     <CommandMethod(AppIni & "STYLES")>
     Public Sub CmdStyles()
-        AcadApp.ShowModalDialog(New PriStyleMan)
+        Using DiaFrm As New PriStyleMan
+            AcadApp.ShowModalDialog(DiaFrm)
+        End Using
     End Sub
 
     <CommandMethod(AppIni & "DWGUPDATE")>
     Public Sub CmdDwgUpdate()
-        AcadApp.ShowModalDialog(New PriDwgUpdate)
+        Using DiaFrm As New PriDwgUpdate
+            AcadApp.ShowModalDialog(DiaFrm)
+        End Using
     End Sub
 
     <CommandMethod(AppIni & "EXPORT")>
     Public Sub CmdExport()
-        AcadApp.ShowModalDialog(New SecWmfExport)
+        Using DiaFrm As New SecWmfExport
+            AcadApp.ShowModalDialog(DiaFrm)
+        End Using
     End Sub
 
     <CommandMethod(AppIni & "DEFAULTS")>
     Public Sub CmdDefaults()
-        AcadApp.ShowModalDialog(New AppDefaults)
+        Using DiaFrm As New AppDefaults
+            AcadApp.ShowModalDialog(DiaFrm)
+        End Using
     End Sub
 
     <CommandMethod(AppIni & "ABOUT")>
     Public Sub CmdAbout()
-        AcadApp.ShowModalDialog(New AppAbout)
+        Using DiaFrm As New AppAbout
+            AcadApp.ShowModalDialog(DiaFrm)
+        End Using
     End Sub
 
 End Class
