@@ -4,17 +4,21 @@ Imports Autodesk.AutoCAD.EditorInput
 Imports AcadApp = Autodesk.AutoCAD.ApplicationServices.Application
 
 ''' <summary>
-''' The commands, one per job. Each only creates the real class and sets it going, and disposes
-''' its dialog once it has closed; the command names are the application prefix AppIni followed
-''' by the job.
+''' The commands, one per job. Each only creates the real class and sets it going; the command
+''' names are the application prefix AppIni followed by the job.
 ''' </summary>
 Public Class AppCommands
 
-    <CommandMethod(AppIni & "NEW")>
-    Public Sub CmdNew()
-        Using DiaFrm As New PriCreateNew
+    ' A dialog is disposed once it has closed, so no hidden one is left as the next one's owner.
+    Private Shared Sub ShowDia(DiaFrm As Form)
+        Using DiaFrm
             AcadApp.ShowModalDialog(DiaFrm)
         End Using
+    End Sub
+
+    <CommandMethod(AppIni & "NEW")>
+    Public Sub CmdNew()
+        ShowDia(New PriCreateNew)
     End Sub
 
     <CommandMethod(AppIni & "UPDATE")>
@@ -41,52 +45,38 @@ Public Class AppCommands
 
         AppPrcLst.Clear()
         AppPrcLst.Add(per.ObjectId)
-        Using DiaFrm As New PriProperties
-            AcadApp.ShowModalDialog(DiaFrm)
-        End Using
+        ShowDia(New PriProperties)
         If AppPrcLst.Contains(per.ObjectId) Then UpdateCollection()
     End Sub
 
     <CommandMethod(AppIni & "MANAGER")>
     Public Sub CmdManager()
-        Using DiaFrm As New PriManager
-            AcadApp.ShowModalDialog(DiaFrm)
-        End Using
+        ShowDia(New PriManager)
     End Sub
 
     <CommandMethod(AppIni & "STYLES")>
     Public Sub CmdStyles()
-        Using DiaFrm As New PriStyleMan
-            AcadApp.ShowModalDialog(DiaFrm)
-        End Using
+        ShowDia(New PriStyleMan)
     End Sub
 
     <CommandMethod(AppIni & "DWGUPDATE")>
     Public Sub CmdDwgUpdate()
-        Using DiaFrm As New PriDwgUpdate
-            AcadApp.ShowModalDialog(DiaFrm)
-        End Using
+        ShowDia(New PriDwgUpdate)
     End Sub
 
     <CommandMethod(AppIni & "EXPORT")>
     Public Sub CmdExport()
-        Using DiaFrm As New SecWmfExport
-            AcadApp.ShowModalDialog(DiaFrm)
-        End Using
+        ShowDia(New SecWmfExport)
     End Sub
 
     <CommandMethod(AppIni & "DEFAULTS")>
     Public Sub CmdDefaults()
-        Using DiaFrm As New AppDefaults
-            AcadApp.ShowModalDialog(DiaFrm)
-        End Using
+        ShowDia(New AppDefaults)
     End Sub
 
     <CommandMethod(AppIni & "ABOUT")>
     Public Sub CmdAbout()
-        Using DiaFrm As New AppAbout
-            AcadApp.ShowModalDialog(DiaFrm)
-        End Using
+        ShowDia(New AppAbout)
     End Sub
 
 End Class
